@@ -1,0 +1,53 @@
+Partial Class QuickMapPolyEdit
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents TabLatLong As System.Windows.Forms.TabPage
+    Friend WithEvents btnJumpToLatLong As System.Windows.Forms.Button
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents txtJumpToLat As System.Windows.Forms.TextBox
+    Friend WithEvents Label25 As System.Windows.Forms.Label
+    Friend WithEvents txtJumpToLong As System.Windows.Forms.TextBox
+    Friend WithEvents btnJumpToLatLongClear As System.Windows.Forms.Button
+    Friend WithEvents btnJumpToLatLongRemove As System.Windows.Forms.Button
+    Friend WithEvents btnPolyAddDraw As System.Windows.Forms.Button
+    Friend WithEvents btnPolyAddDrawLine As System.Windows.Forms.Button
+    Friend WithEvents btnJumpToGrid As System.Windows.Forms.Button
+    Friend WithEvents txtJumpToGrid As System.Windows.Forms.TextBox
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents Label30 As System.Windows.Forms.Label
+    Friend WithEvents txtJumpToPolyByName As System.Windows.Forms.TextBox
+    Friend WithEvents btnJumpToPolyByName As System.Windows.Forms.Button
+    Friend WithEvents btnJumpToPolyByPID As System.Windows.Forms.Button
+    Friend WithEvents txtJumpToPolyByPID As System.Windows.Forms.TextBox
+    Friend WithEvents Label31 As System.Windows.Forms.Label
+    Friend WithEvents Timer_LockRefresh As System.Windows.Forms.Timer
+    Friend WithEvents CheckBox_HideExpired As System.Windows.Forms.CheckBox
+    Friend WithEvents btnViewCGridIntersects As System.Windows.Forms.Button
+    Friend WithEvents btnZoomOUT As System.Windows.Forms.Button
+    Friend WithEvents btnZoomIN As System.Windows.Forms.Button
+    Friend WithEvents btnTest As System.Windows.Forms.Button
+    Friend WithEvents btnPolyAddLine As System.Windows.Forms.Button
+    Friend WithEvents btnViewTR As System.Windows.Forms.Button
+    Friend WithEvents btnManagePolygons As System.Windows.Forms.Button
+    Friend WithEvents CheckBox_AlternateRoadLayer As System.Windows.Forms.CheckBox
+    Friend WithEvents btnFade As System.Windows.Forms.Button
+    Friend WithEvents lblServer As System.Windows.Forms.Label
+    Friend WithEvents CheckBoxCountyQuads As System.Windows.Forms.CheckBox
+    Friend WithEvents ComboBoxOupsQuad As System.Windows.Forms.ComboBox
+    Friend WithEvents btnJumpToOupsQuad As System.Windows.Forms.Button
+    Friend WithEvents LabelOupsQuad2 As System.Windows.Forms.Label
+    Friend WithEvents LabelOupsQuad1 As System.Windows.Forms.Label
+    Friend WithEvents btnViewPolygonChanges As System.Windows.Forms.Button
+    Friend WithEvents TabPageOrtho As System.Windows.Forms.TabPage
+    Friend WithEvents cbOrthoStreets As System.Windows.Forms.CheckBox
+    Friend WithEvents btnImageColorReset As System.Windows.Forms.Button
+    Friend WithEvents txtImageTransparency As System.Windows.Forms.TextBox
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents txtImageRed As System.Windows.Forms.TextBox
+    Friend WithEvents tbImageBlue As System.Windows.Forms.TrackBar
+    Friend WithEvents tbImageGamma As System.Windows.Forms.TrackBar
+    Friend WithEvents txtImageGreen As System.Windows.Forms.TextBox
+End Class
