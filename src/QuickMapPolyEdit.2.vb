@@ -15,7 +15,7 @@ Partial Public Class QuickMapPolyEdit
     ''' </summary>
     Private FEET_PER_MILE As Double = 5280.0
 
-    Private m_bReadOnly As Boolean = False
+    Friend m_bReadOnly As Boolean = False
 
     Private m_bPosting As Boolean = False
     Private m_MapCoords As PolyMap.MapCoordinates = New PolyMap.MapCoordinates
