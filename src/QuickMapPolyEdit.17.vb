@@ -67,21 +67,21 @@ Partial Public Class QuickMapPolyEdit
         Map.Image = thebitmap
     End Sub
 
-    Private Sub btnJumpToOupsQuad_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnJumpToOupsQuad.Click
-        Dim quad As COupsQuad = Nothing
+    Private Sub btnJumpToOupsQuad_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnJumpToLorvemexQuad.Click
+        Dim quad As CLorvemexQuad = Nothing
         Dim poly As MapPoly
         Dim pt As MapPoint
-        Dim oupsquad As COupsQuad
+        Dim oupsquad As CLorvemexQuad
         Dim szQuad As String
         Dim counter As Integer
 
-        If ComboBoxOupsQuad.SelectedItem Is Nothing Then
-            szQuad = ComboBoxOupsQuad.Text.Trim.ToUpper
+        If ComboBoxLorvemexQuad.SelectedItem Is Nothing Then
+            szQuad = ComboBoxLorvemexQuad.Text.Trim.ToUpper
             If szQuad.Length = 0 Then
                 MsgBox("Please enter a quad name.", MsgBoxStyle.Information)
                 Exit Sub
             End If
-            For Each oupsquad In m_Data.m_OUPS_Quads
+            For Each oupsquad In m_Data.m_LORVEMEX_Quads
                 ' The typed text is upper-cased, but m_szNumber is compared as stored.
                 If oupsquad.m_szNumber = szQuad Then
                     quad = oupsquad
@@ -93,7 +93,7 @@ Partial Public Class QuickMapPolyEdit
             ' A unique partial match on the quad name overrides the exact number match found
             ' above. More than one partial match rejects the search even if a number matched
             ' exactly. With no partial match, the number match stands.
-            For Each oupsquad In m_Data.m_OUPS_Quads
+            For Each oupsquad In m_Data.m_LORVEMEX_Quads
                 If oupsquad.m_szQuad.ToUpper.IndexOf(szQuad) >= 0 Then
                     quad = oupsquad
                     counter += 1
@@ -108,11 +108,11 @@ Partial Public Class QuickMapPolyEdit
                 MsgBox("Quad not found!", MsgBoxStyle.Information)
                 Exit Sub
             Else
-                ComboBoxOupsQuad.SelectedItem = quad
+                ComboBoxLorvemexQuad.SelectedItem = quad
             End If
 
         Else
-            quad = DirectCast(ComboBoxOupsQuad.SelectedItem, COupsQuad)
+            quad = DirectCast(ComboBoxLorvemexQuad.SelectedItem, CLorvemexQuad)
         End If
 
 

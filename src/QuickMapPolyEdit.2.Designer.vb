@@ -36,10 +36,10 @@ Partial Class QuickMapPolyEdit
     Friend WithEvents btnFade As System.Windows.Forms.Button
     Friend WithEvents lblServer As System.Windows.Forms.Label
     Friend WithEvents CheckBoxCountyQuads As System.Windows.Forms.CheckBox
-    Friend WithEvents ComboBoxOupsQuad As System.Windows.Forms.ComboBox
-    Friend WithEvents btnJumpToOupsQuad As System.Windows.Forms.Button
-    Friend WithEvents LabelOupsQuad2 As System.Windows.Forms.Label
-    Friend WithEvents LabelOupsQuad1 As System.Windows.Forms.Label
+    Friend WithEvents ComboBoxLorvemexQuad As System.Windows.Forms.ComboBox
+    Friend WithEvents btnJumpToLorvemexQuad As System.Windows.Forms.Button
+    Friend WithEvents LabelLorvemexQuad2 As System.Windows.Forms.Label
+    Friend WithEvents LabelLorvemexQuad1 As System.Windows.Forms.Label
     Friend WithEvents btnViewPolygonChanges As System.Windows.Forms.Button
     Friend WithEvents TabPageOrtho As System.Windows.Forms.TabPage
     Friend WithEvents cbOrthoStreets As System.Windows.Forms.CheckBox

@@ -290,24 +290,24 @@ Partial Public Class QuickMapPolyEdit
 
         '//////////////////////////////////////////////////
         '// setup the OUPS quads, if available...
-        If (m_Data.m_OUPS_Quads Is Nothing) Then
-            Me.btnJumpToOupsQuad.Enabled = False
-            Me.btnJumpToOupsQuad.Visible = False
-            Me.LabelOupsQuad1.Enabled = False
-            Me.LabelOupsQuad1.Visible = False
-            Me.LabelOupsQuad2.Enabled = False
-            Me.LabelOupsQuad2.Visible = False
-            Me.ComboBoxOupsQuad.Enabled = False
-            Me.ComboBoxOupsQuad.Visible = False
+        If (m_Data.m_LORVEMEX_Quads Is Nothing) Then
+            Me.btnJumpToLorvemexQuad.Enabled = False
+            Me.btnJumpToLorvemexQuad.Visible = False
+            Me.LabelLorvemexQuad1.Enabled = False
+            Me.LabelLorvemexQuad1.Visible = False
+            Me.LabelLorvemexQuad2.Enabled = False
+            Me.LabelLorvemexQuad2.Visible = False
+            Me.ComboBoxLorvemexQuad.Enabled = False
+            Me.ComboBoxLorvemexQuad.Visible = False
             Me.CheckBoxCountyQuads.Visible = False
             Me.CheckBoxCountyQuads.Enabled = False
             Me.CheckBoxCountyQuads.Checked = False
         Else
             ' The quads are sorted before being added, so the combo box lists them in sorted
-            ' order. When m_OUPS_Quads is Nothing, all quad controls are hidden instead.
-            Me.m_Data.m_OUPS_Quads.Sort()
-            For Each oQuad As COupsQuad In Me.m_Data.m_OUPS_Quads
-                Me.ComboBoxOupsQuad.Items.Add(oQuad)
+            ' order. When m_LORVEMEX_Quads is Nothing, all quad controls are hidden instead.
+            Me.m_Data.m_LORVEMEX_Quads.Sort()
+            For Each oQuad As CLorvemexQuad In Me.m_Data.m_LORVEMEX_Quads
+                Me.ComboBoxLorvemexQuad.Items.Add(oQuad)
             Next
         End If
 

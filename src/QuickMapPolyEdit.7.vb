@@ -172,10 +172,10 @@ Partial Public Class QuickMapPolyEdit
         '
         ' Fill the Guraranteed or 99% County Subdivisions
         '
-        If CheckBoxCountyQuads.Checked = True And m_Data.m_OUPS_Quads Is Nothing = False Then
+        If CheckBoxCountyQuads.Checked = True And m_Data.m_LORVEMEX_Quads Is Nothing = False Then
             Try
-                Dim q As COupsQuad
-                For Each q In m_Data.m_OUPS_Quads
+                Dim q As CLorvemexQuad
+                For Each q In m_Data.m_LORVEMEX_Quads
                     gd = q.m_poly
 
                     'loop through the polygon parts (if multipart) and highlight myPoly
