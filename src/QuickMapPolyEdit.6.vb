@@ -211,6 +211,23 @@ Partial Public Class QuickMapPolyEdit
                     2, 2, m_OrthoStreetsNewStreetsLayer.Width + 4, m_OrthoStreetsNewStreetsLayer.Height + 4, GraphicsUnit.Pixel, ia)
         End If
     End Sub
+    ''' <summary>
+    ''' A new width x height image, transparent where img does not fall: img turned clockwise by
+    ''' angle degrees and scaled by xZoom/yZoom about its centre, then moved by the pixel offsets.
+    ''' </summary>
+    Friend Shared Function RotateImage(ByVal img As Image, ByVal angle As Double, ByVal xZoom As Double, ByVal yZoom As Double, _
+            ByVal xOffset As Integer, ByVal yOffset As Integer, ByVal width As Integer, ByVal height As Integer) As Image
+        Dim bmp As New Bitmap(width, height, PixelFormat.Format32bppArgb)
+        Dim g As Graphics = Graphics.FromImage(bmp)
+
+        g.Clear(Color.Transparent)
+        g.TranslateTransform(xOffset + img.Width / 2, yOffset + img.Height / 2)
+        g.RotateTransform(angle)
+        g.ScaleTransform(xZoom, yZoom)
+        g.DrawImage(img, CSng(-img.Width / 2), CSng(-img.Height / 2), img.Width, img.Height)
+        g.Dispose()
+        Return bmp
+    End Function
 	
     ' MODES:
     ' =============================================
