@@ -662,6 +662,7 @@ Partial Public Class QuickMapPolyEdit
         m_AllOfStreet = New Collection
         m_AllOfCross = New Collection
         m_Highlighted = New Collection
+        m_Blocks = New Collection
 
         ' New empty points replace the jump markers, so nothing is left for the next redraw to
         ' show.

@@ -285,6 +285,7 @@ Partial Public Class QuickMapPolyEdit
     ' keeps the view centred.
     Map_Zoom(m_Data.m_szState, m_Data.m_szCounty, m_MapCoords.Top - m_MapCoords.Height / 2, m_MapCoords.Left + m_MapCoords.Width / 2, m_nAltitude.ToString, Map, m_MapCoords)
     Map.Refresh()
+    UpdateUI()
   End Sub
 
   ''' <summary>
@@ -297,6 +298,7 @@ Partial Public Class QuickMapPolyEdit
     SetCurrentAltitude(nAlt)
     Map_Zoom(m_Data.m_szState, m_Data.m_szCounty, m_MapCoords.Top - m_MapCoords.Height / 2, m_MapCoords.Left + m_MapCoords.Width / 2, m_nAltitude.ToString, Map, m_MapCoords)
     Map.Refresh()
+    UpdateUI()
   End Sub
 
   Private Sub btnTest_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnTest.Click

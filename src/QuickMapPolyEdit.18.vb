@@ -9,10 +9,10 @@ Partial Public Class QuickMapPolyEdit
 
 
     Private Sub GetOrthoStreets()
-        ' Rgb565 has no alpha channel, so the background is filled with magenta here and that
+        ' Rgb has no alpha channel, so the background is filled with magenta here and that
         ' colour is made transparent only after the bitmap is copied to a 32-bit ARGB bitmap at
         ' the end.
-        Dim bmStreets As New Bitmap(Map.Width, Map.Height, PixelFormat.Format16bppRgb565)
+        Dim bmStreets As New Bitmap(Map.Width, Map.Height, PixelFormat.Format32bppRgb)
         Dim gStreets As Graphics = Graphics.FromImage(bmStreets)
         Dim rClip As New Rectangle(0, 0, Map.Width, Map.Height)
         gStreets.SetClip(rClip)
@@ -486,8 +486,7 @@ Partial Public Class QuickMapPolyEdit
         Dim rgbValues(imageBytesInt - 1) As Byte
         Marshal.Copy(theImagePtr, rgbValues, 0, imageBytesInt)
         For i As Integer = 0 To rgbValues.Length - 1 Step 4
-            ' Bytes are in B,G,R,A order. Magenta 255,0,255 survives the 565 round trip exactly,
-            ' so the background fill matches here.
+            ' Bytes are in B,G,R,A order, so the magenta background fill matches here.
             If rgbValues(i) = 255 And rgbValues(i + 1) = 0 And _
                 rgbValues(i + 2) = 255 Then
                 rgbValues(i + 3) = 0

@@ -4,13 +4,13 @@ Partial Public Class QuickMapPolyEdit
   Inherits System.Windows.Forms.Form
 
   Private Sub GetOrthoStreetsNewStreetsLayer(szState As String, szCounty As String, nAltitude As Integer, szStreetLayer As String)
-    Dim OrthoStreetsNewStreetsLayer As Image = New Bitmap(Map.Width, Map.Height, System.Drawing.Imaging.PixelFormat.Format16bppRgb565)
+    Dim OrthoStreetsNewStreetsLayer As Image = New Bitmap(Map.Width, Map.Height, System.Drawing.Imaging.PixelFormat.Format32bppRgb)
     Dim gOrthoStreetsNewStreetsLayer As Graphics = Graphics.FromImage(OrthoStreetsNewStreetsLayer)
 
     gOrthoStreetsNewStreetsLayer.SetClip(New Rectangle(0, 0, Map.Width, Map.Height), System.Drawing.Drawing2D.CombineMode.Replace)
 
-    ' Magenta is the background key that is cleared to transparent at the end. It survives the
-    ' RGB565 format exactly, so no road or label color may use it.
+    ' Magenta is the background key that is cleared to transparent at the end, so no road or
+    ' label color may use it.
     gOrthoStreetsNewStreetsLayer.FillRectangle(New SolidBrush(Color.Magenta), 0, 0, Map.Width, Map.Height)
 
     Dim szCmdResults As String = m_Data.m_AppData.m_Newtin.GetCommand("QMBulk;getshapes;" & szState & ";" & szCounty & ";" & szStreetLayer & ";fullname:cfcc2:isalt;;" & m_MapCoords.Top & ";" & m_MapCoords.Bottom & ";" & m_MapCoords.Left & ";" & m_MapCoords.Right & ";False", True)
@@ -427,8 +427,7 @@ Partial Public Class QuickMapPolyEdit
     End If
     m_OrthoStreetsNewStreetsLayer = OrthoStreetsNewStreetsLayer
 
-    ' The RGB565 layer has no alpha channel, so it is copied into a new bitmap before alpha is
-    ' edited.
+    ' The layer has no alpha channel, so it is copied into a new bitmap before alpha is edited.
     Dim oImage As Bitmap = New Bitmap(m_OrthoStreetsNewStreetsLayer)
     Dim oRectangle As Rectangle = New Rectangle(0, 0, oImage.Width, oImage.Height)
     Dim oBitmapData As System.Drawing.Imaging.BitmapData = oImage.LockBits(oRectangle, System.Drawing.Imaging.ImageLockMode.ReadOnly, oImage.PixelFormat)
