@@ -542,6 +542,14 @@ Public Class AppData
 
     Private m_ConnectionInfo As New ConnectionInfo
     Public m_Lanletra As Lanletra = Nothing
+    ''' <summary>
+    ''' The server client under its other name: always the current m_Lanletra.
+    ''' </summary>
+    Public ReadOnly Property m_Newtin() As Lanletra
+        Get
+            Return m_Lanletra
+        End Get
+    End Property
     Private m_ConnectionInfoMainServer As New ConnectionInfo
     Public m_bOrthosEnabled As Boolean = False
     Public m_Ortho_Adjustments As New COrthoAdjustments

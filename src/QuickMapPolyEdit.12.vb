@@ -12,7 +12,7 @@ Partial Public Class QuickMapPolyEdit
 
         Dim oResult As String
         Dim bIsPlace As Boolean = True
-        Dim oNewtin As Newtin = m_Data.m_AppData.m_Newtin
+        Dim oNewtin As Lanletra = m_Data.m_AppData.m_Newtin
 
         'check for place drop
         oResult = oNewtin.GetCommand("QMBulk;getattribs;" & _
