@@ -1,7 +1,9 @@
 ''' <summary>
 ''' The main window's jobs through the program's own classes, on the server stand-in's seed data;
-''' each test has its own fresh database file.
+''' each test has its own fresh database file. Classes that use the stand-in share the "Server"
+''' collection, so that none runs beside another.
 ''' </summary>
+<Collection("Server")>
 Public Class ServerJobsTests
     Implements IDisposable
 
