@@ -91,7 +91,7 @@ Partial Public Class QuickMapColorLegend
         Me.Label1.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Label1.Location = New System.Drawing.Point(8, 152)
         Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(208, 16)
+        Me.Label1.Size = New System.Drawing.Size(208, 20)
         Me.Label1.TabIndex = 0
         Me.Label1.Text = "Existing Polygons:"
         '
@@ -100,7 +100,7 @@ Partial Public Class QuickMapColorLegend
         Me.Label2.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Label2.Location = New System.Drawing.Point(8, 8)
         Me.Label2.Name = "Label2"
-        Me.Label2.Size = New System.Drawing.Size(200, 16)
+        Me.Label2.Size = New System.Drawing.Size(200, 20)
         Me.Label2.TabIndex = 1
         Me.Label2.Text = "New Polygons:"
         '
@@ -279,7 +279,7 @@ Partial Public Class QuickMapColorLegend
         Me.Label14.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Label14.Location = New System.Drawing.Point(8, 296)
         Me.Label14.Name = "Label14"
-        Me.Label14.Size = New System.Drawing.Size(208, 16)
+        Me.Label14.Size = New System.Drawing.Size(208, 20)
         Me.Label14.TabIndex = 22
         Me.Label14.Text = "Existing Grids:"
         '

@@ -74,7 +74,7 @@ Partial Public Class QuickMapPolyEdit
     Private Sub QuickMapPolyEdit_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         ' Holding Shift alone in gridding mode switches to Move for panning. The previous mode is
         ' saved so KeyUp can restore it.
-        If IsFormInGriddingMode() AndAlso e.KeyCode = Keys.ShiftKey AndAlso e.KeyValue = CInt(Keys.ShiftKey) AndAlso e.Control = False AndAlso e.Alt = False Then
+        If IsFormInGriddingMode() AndAlso e.KeyCode = Keys.ShiftKey AndAlso e.Control = False AndAlso e.Alt = False Then
             m_bShiftMode = True
             m_FormModeLast = m_FormMode
             m_FormMode = QuickMapMode.Move
@@ -144,7 +144,7 @@ Partial Public Class QuickMapPolyEdit
     Private Sub QuickMapPolyEdit_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
         ' The mode is restored only if it is still Move and the switch came from Shift. A mode
         ' chosen while Shift was held is kept.
-        If m_FormMode = QuickMapMode.Move AndAlso e.KeyCode = Keys.ShiftKey AndAlso e.KeyValue = CInt(Keys.ShiftKey) AndAlso e.Control = False AndAlso e.Alt = False AndAlso m_bShiftMode = True Then
+        If m_FormMode = QuickMapMode.Move AndAlso e.KeyCode = Keys.ShiftKey AndAlso e.Control = False AndAlso e.Alt = False AndAlso m_bShiftMode = True Then
             m_bShiftMode = False
             m_FormMode = m_FormModeLast
 
