@@ -67,7 +67,7 @@ Partial Public Class QuickMapPolyEdit
         Map.Image = thebitmap
     End Sub
 
-    Private Sub btnJumpToOupsQuad_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnJumpToLorvemexQuad.Click
+    Friend Sub btnJumpToOupsQuad_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnJumpToLorvemexQuad.Click
         Dim quad As CLorvemexQuad = Nothing
         Dim poly As MapPoly
         Dim pt As MapPoint
