@@ -160,7 +160,7 @@ Partial Public Class QuickMapPolyEdit
     ''' Ends a zoom, commits a dragged vertex, or turns a finished freehand stroke into a checked
     ''' polygon added to the member's selections.
     ''' </summary>
-    Private Sub Map_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Map.MouseUp
+    Friend Sub Map_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Map.MouseUp
         ' A zoom gesture ends here and exits, so edit and draw handling below never run on the
         ' same release.
         If m_bZooming = True Then

@@ -71,7 +71,7 @@ Partial Public Class QuickMapPolyEdit
 #End Region
 
 #Region "Form Key Events - Ctrl/Shift Modes"
-    Private Sub QuickMapPolyEdit_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Friend Sub QuickMapPolyEdit_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         ' Holding Shift alone in gridding mode switches to Move for panning. The previous mode is
         ' saved so KeyUp can restore it.
         If IsFormInGriddingMode() AndAlso e.KeyCode = Keys.ShiftKey AndAlso e.Control = False AndAlso e.Alt = False Then
@@ -141,7 +141,7 @@ Partial Public Class QuickMapPolyEdit
 
     End Sub
 
-    Private Sub QuickMapPolyEdit_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
+    Friend Sub QuickMapPolyEdit_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
         ' The mode is restored only if it is still Move and the switch came from Shift. A mode
         ' chosen while Shift was held is kept.
         If m_FormMode = QuickMapMode.Move AndAlso e.KeyCode = Keys.ShiftKey AndAlso e.Control = False AndAlso e.Alt = False AndAlso m_bShiftMode = True Then

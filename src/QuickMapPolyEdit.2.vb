@@ -18,13 +18,13 @@ Partial Public Class QuickMapPolyEdit
     Friend m_bReadOnly As Boolean = False
 
     Private m_bPosting As Boolean = False
-    Private m_MapCoords As PolyMap.MapCoordinates = New PolyMap.MapCoordinates
+    Friend m_MapCoords As PolyMap.MapCoordinates = New PolyMap.MapCoordinates
     Private m_nAltitude As Integer = -1
 
     Private m_OrthoCoords As PolyMap.MapCoordinates = New PolyMap.MapCoordinates
     Private m_VginOrtho As Boolean = False
 
-    Private m_FormMode As QuickMapMode = QuickMapMode.Move
+    Friend m_FormMode As QuickMapMode = QuickMapMode.Move
     Private m_FormModeLast As QuickMapMode = QuickMapMode.Move
 
     Private m_bShiftMode As Boolean = False
@@ -73,7 +73,7 @@ Partial Public Class QuickMapPolyEdit
     ''' The last entry pushed is the first one popped. Entries are untyped Objects, so each pop has
     ''' to be cast back.
     ''' </summary>
-    Private m_ZoomLast As Stack = New Stack()
+    Friend m_ZoomLast As Stack = New Stack()
     Private m_bSearchTabOpen As Boolean = False
 
     Private m_Abbr As Abbr = New Abbr()

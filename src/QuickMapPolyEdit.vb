@@ -127,7 +127,7 @@ Partial Public Class QuickMapPolyEdit
     ''' </summary>
     Private m_MapMouseDownButton As System.Windows.Forms.MouseButtons
 
-    Private m_bZooming As Boolean
+    Friend m_bZooming As Boolean
     Private m_ZoomStartPoint As Drawing.Point
 
 
