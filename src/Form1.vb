@@ -43,7 +43,6 @@ Public Class Form1
             Dim szError As String
             szError = String.Format("Startup Error:{0}{0}{1}", vbCrLf, m_AppData.m_szLastError)
             MsgBox(szError, MsgBoxStyle.OKOnly Or MsgBoxStyle.Exclamation, "Startup Error")
-            Application.Exit()
             End
         End If
         ' The order of these icons fixes the indexes: 0 means the member has no polygon selections
@@ -73,7 +72,6 @@ Public Class Form1
                 frm.Dispose()
                 frm = Nothing
                 If nResult = Windows.Forms.DialogResult.Cancel Then
-                    Application.Exit()
                     End
                 End If
                 BringToFront()
@@ -824,7 +822,6 @@ GRIDS_AGAIN2:
     ''' Closing ends the whole process immediately, not just this form.
     ''' </summary>
     Private Sub Form1_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-        Application.Exit()
         End
     End Sub
 
