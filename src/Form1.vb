@@ -618,6 +618,17 @@ Public Class Form1
         FORM.ShowDialog(Me)
         If FORM.m_Data.m_bSuccess Then
             FORM.Dispose()
+            ' Duplicate county grid names are shown first: Cancel opens no editor.
+            If P.m_CountyGridsDuplicates.Count > 0 Then
+                Dim DUP As New FormWarningDuplicateGrids
+                DUP.m_Data = P
+                If DUP.ShowDialog(Me) <> Windows.Forms.DialogResult.Yes Then
+                    Me.Cursor = Cursors.Default
+                    If (bReadOnly = False) Then m_AppData.m_Lanletra.Lock_Delete(szKeyString, szMessage)
+                    If m_AppData.IsMigrationCounty(szCountyKey) Then m_AppData.SwitchToMainServer()
+                    Return
+                End If
+            End If
             Dim QMP As QuickMapPolyEdit
             QMP = New QuickMapPolyEdit
             QMP.m_Data = P

@@ -149,9 +149,8 @@ Public Class FormLoadDataThread
             aryResultsA_grids = szResult.Split(";")
             If aryResultsA_grids(0) <> "OK" Then
                 If MsgBox(szResult, MsgBoxStyle.RetryCancel) = MsgBoxResult.Cancel Then
-                    ' Cancel at this step returns True, unlike the county step, so Stopped reports
-                    ' success with only the data loaded so far.
-                    Return True
+                    ' Cancel stops the load with False, as at the county step.
+                    Return False
                 End If
             End If
         Loop Until aryResultsA_grids(0) = "OK"

@@ -75,3 +75,8 @@ INSERT INTO [Layer_Shapes] ([layer], [state], [county], [name], [shape])
     printf('%.9f %.9f,%.9f %.9f,%.9f %.9f,%.9f %.9f,%.9f %.9f', [c] / 240.0 - 180, [r] / 240.0, ([c] + 1) / 240.0 - 180, [r] / 240.0,
       ([c] + 1) / 240.0 - 180, ([r] + 1) / 240.0, [c] / 240.0 - 180, ([r] + 1) / 240.0, [c] / 240.0 - 180, [r] / 240.0)
   FROM [cells];
+
+-- A second BIRCHWOOD grid named as the cell OHE01 selected there (9601 * 86400 + 23284), lying just
+-- east of the county: the editor warns of duplicate grid names first.
+INSERT INTO [Layer_Shapes] ([layer], [state], [county], [name], [shape]) VALUES
+  ('Grids', 'OH', 'BIRCHWOOD', 9601 * 86400 + 23284, '-82.95 40.004166667,-82.945833333 40.004166667,-82.945833333 40.008333333,-82.95 40.008333333,-82.95 40.004166667');
