@@ -545,7 +545,7 @@ Partial Public Class QuickMapPolyEdit
         tbImageBlue.Value = 10
         tbImageGamma.Value = 10
 
-        Map.Refresh()
+        tbImage_Scroll(Nothing, Nothing)
     End Sub
 
 
