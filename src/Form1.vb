@@ -43,7 +43,6 @@ Public Class Form1
             Dim szError As String
             szError = String.Format("Startup Error:{0}{0}{1}", vbCrLf, m_AppData.m_szLastError)
             MsgBox(szError, MsgBoxStyle.OKOnly Or MsgBoxStyle.Exclamation, "Startup Error")
-            Application.Exit()
             End
         End If
         ' The order of these icons fixes the indexes: 0 means the member has no polygon selections
@@ -73,7 +72,6 @@ Public Class Form1
                 frm.Dispose()
                 frm = Nothing
                 If nResult = Windows.Forms.DialogResult.Cancel Then
-                    Application.Exit()
                     End
                 End If
                 BringToFront()
@@ -620,6 +618,17 @@ Public Class Form1
         FORM.ShowDialog(Me)
         If FORM.m_Data.m_bSuccess Then
             FORM.Dispose()
+            ' Duplicate county grid names are shown first: Cancel opens no editor.
+            If P.m_CountyGridsDuplicates.Count > 0 Then
+                Dim DUP As New FormWarningDuplicateGrids
+                DUP.m_Data = P
+                If DUP.ShowDialog(Me) <> Windows.Forms.DialogResult.Yes Then
+                    Me.Cursor = Cursors.Default
+                    If (bReadOnly = False) Then m_AppData.m_Lanletra.Lock_Delete(szKeyString, szMessage)
+                    If m_AppData.IsMigrationCounty(szCountyKey) Then m_AppData.SwitchToMainServer()
+                    Return
+                End If
+            End If
             Dim QMP As QuickMapPolyEdit
             QMP = New QuickMapPolyEdit
             QMP.m_Data = P
@@ -824,7 +833,6 @@ GRIDS_AGAIN2:
     ''' Closing ends the whole process immediately, not just this form.
     ''' </summary>
     Private Sub Form1_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-        Application.Exit()
         End
     End Sub
 
