@@ -81,7 +81,8 @@ Partial Public Class QuickMapPolyEdit
             SetMapCursorForCurrentMode()
         End If
 
-        If e.KeyCode = Keys.ControlKey AndAlso e.KeyValue = CInt(Keys.ControlKey) Then
+        ' Mono's KeyValue carries the modifier bits (Control | ControlKey), hence the mask.
+        If e.KeyCode = Keys.ControlKey AndAlso (e.KeyValue And &HFFFF) = CInt(Keys.ControlKey) Then
             m_bCtrlMode = True
         End If
 

@@ -755,7 +755,8 @@ Partial Public Class QuickMapPolyEdit
 
         ' Setting e.Cancel keeps focus in the picker until a date no earlier than
         ' m_GS_EffectiveNow is entered.
-        If DateTime_NEW_Effective.Value.CompareTo(m_GS_EffectiveNow) < 0 Then
+        ' A disabled picker is skipped: Mono validates every picker on closing, disabled ones too.
+        If DateTime_NEW_Effective.Enabled AndAlso DateTime_NEW_Effective.Value.CompareTo(m_GS_EffectiveNow) < 0 Then
             MsgBox("Effective Date For New Polygons Cannot Be Before NOW!", MsgBoxStyle.Exclamation, "Invalid Date")
             e.Cancel = True
         End If
@@ -794,7 +795,7 @@ Partial Public Class QuickMapPolyEdit
 
         ' Here only an expiry before the effective date is refused. Equality is caught later by
         ' ValidateGridDates.
-        If DateTime_NEW_Expire.Value.CompareTo(EffectiveDateNewGrid) < 0 Then
+        If DateTime_NEW_Expire.Enabled AndAlso DateTime_NEW_Expire.Value.CompareTo(EffectiveDateNewGrid) < 0 Then
             MsgBox("Expires Date For New Polygons Cannot Be Before Effective Date!", MsgBoxStyle.Exclamation, "Invalid Date")
             e.Cancel = True
         End If
@@ -832,7 +833,7 @@ Partial Public Class QuickMapPolyEdit
             ByVal e As CancelEventArgs) _
             Handles DateTime_CURRENT_Effective.Validating
 
-        If DateTime_CURRENT_Effective.Value.CompareTo(m_GS_EffectiveNow) < 0 Then
+        If DateTime_CURRENT_Effective.Enabled AndAlso DateTime_CURRENT_Effective.Value.CompareTo(m_GS_EffectiveNow) < 0 Then
             MsgBox("Effective Date For Current Grids Cannot Be Before NOW!", MsgBoxStyle.Exclamation, "Invalid Date")
             e.Cancel = True
         End If
@@ -870,7 +871,7 @@ Partial Public Class QuickMapPolyEdit
             ByVal e As CancelEventArgs) _
             Handles DateTime_CURRENT_Expire.Validating
 
-        If DateTime_CURRENT_Expire.Value.CompareTo(EffectiveDateCurrentGrid) < 0 Then
+        If DateTime_CURRENT_Expire.Enabled AndAlso DateTime_CURRENT_Expire.Value.CompareTo(EffectiveDateCurrentGrid) < 0 Then
             MsgBox("Expires Date For Current Grids Cannot Be Before Effective Date!", MsgBoxStyle.Exclamation, "Invalid Date")
             e.Cancel = True
         End If
