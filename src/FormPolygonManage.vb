@@ -187,7 +187,7 @@ Public Class FormPolygonManage
             End If
         End If
     End Sub
-    Private Function MAKE_MODIFICATIONS() As Integer
+    Friend Function MAKE_MODIFICATIONS() As Integer
         Dim MODS As New SelectionAttributeModification(m_GS_EffectiveNow)
 
         MAKE_MODIFICATIONS = 0 ' POLYGONS MODIFIED

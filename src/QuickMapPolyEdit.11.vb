@@ -15,7 +15,7 @@ Partial Public Class QuickMapPolyEdit
     '--  Polygon & Vertex Selection
 
     '--------------------------------------------------------------------
-    Private Sub Map_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Map.Click
+    Friend Sub Map_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Map.Click
         '-- Validate grid drop down dates prior to allowing any map clicks for start-end dates...
         If ValidateGridDates() = False Then Exit Sub
 

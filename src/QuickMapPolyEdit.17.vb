@@ -144,7 +144,7 @@ Partial Public Class QuickMapPolyEdit
         End If
     End Sub
 
-    Private Sub PolygonInputGate(ByRef poly As MapPoly, ByRef thePoly As ArrayList)
+    Friend Sub PolygonInputGate(ByRef poly As MapPoly, ByRef thePoly As ArrayList)
         Dim partCount As Integer
         Dim bUseTR As Boolean
         Dim extent As MapRect

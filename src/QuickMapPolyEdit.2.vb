@@ -18,7 +18,7 @@ Partial Public Class QuickMapPolyEdit
     Friend m_bReadOnly As Boolean = False
 
     Private m_bPosting As Boolean = False
-    Private m_MapCoords As PolyMap.MapCoordinates = New PolyMap.MapCoordinates
+    Friend m_MapCoords As PolyMap.MapCoordinates = New PolyMap.MapCoordinates
     Private m_nAltitude As Integer = -1
 
     Private m_OrthoCoords As PolyMap.MapCoordinates = New PolyMap.MapCoordinates

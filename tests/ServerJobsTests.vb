@@ -21,7 +21,7 @@ Public Class ServerJobsTests
     ''' <summary>
     ''' Waits for a worker thread's Stopped event.
     ''' </summary>
-    Private Class Done
+    Friend Class Done
         Private m_bSuccess As Boolean
         Private ReadOnly m_Event As New Threading.ManualResetEvent(False)
         Public Sub Stopped(ByVal bSuccess As Boolean)
@@ -37,7 +37,7 @@ Public Class ServerJobsTests
     ''' <summary>
     ''' Start as Form1 and FormInit run it; Nothing signs in with the stand-in's settings.
     ''' </summary>
-    Private Shared Function Init(ByVal szAccount As String, ByRef app As AppData) As Boolean
+    Friend Shared Function Init(ByVal szAccount As String, ByRef app As AppData) As Boolean
         app = New AppData
         If szAccount Is Nothing Then app.m_Lanletra = New Lanletra() Else app.m_Lanletra = New Lanletra("localhost", 8080, szAccount, "x")
         Dim param As New MbrGridMain_INIT_PARAMS
@@ -52,7 +52,7 @@ Public Class ServerJobsTests
     ''' <summary>
     ''' The load of ASHWOOD county for a member, with the parameters Form1.ENTER_MAPPING gives.
     ''' </summary>
-    Private Shared Function Load(ByVal app As AppData, ByVal szCode As String, ByVal nMemberID As Integer) As FormLoadDataParams
+    Friend Shared Function Load(ByVal app As AppData, ByVal szCode As String, ByVal nMemberID As Integer) As FormLoadDataParams
         Dim dr As DataRow = app.m_DS_Counties.Tables(0).Rows(0)
         Dim p As New FormLoadDataParams
         p.m_AppData = app
