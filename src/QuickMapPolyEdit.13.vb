@@ -74,14 +74,14 @@ Partial Public Class QuickMapPolyEdit
     Private Sub QuickMapPolyEdit_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         ' Holding Shift alone in gridding mode switches to Move for panning. The previous mode is
         ' saved so KeyUp can restore it.
-        If IsFormInGriddingMode() AndAlso e.KeyCode = Keys.ShiftKey AndAlso e.KeyValue = CInt(Keys.ShiftKey) AndAlso e.Control = False AndAlso e.Alt = False Then
+        ' Mono's KeyValue carries the modifier bits (Shift | ShiftKey), hence the masks.
+        If IsFormInGriddingMode() AndAlso e.KeyCode = Keys.ShiftKey AndAlso (e.KeyValue And &HFFFF) = CInt(Keys.ShiftKey) AndAlso e.Control = False AndAlso e.Alt = False Then
             m_bShiftMode = True
             m_FormModeLast = m_FormMode
             m_FormMode = QuickMapMode.Move
             SetMapCursorForCurrentMode()
         End If
 
-        ' Mono's KeyValue carries the modifier bits (Control | ControlKey), hence the mask.
         If e.KeyCode = Keys.ControlKey AndAlso (e.KeyValue And &HFFFF) = CInt(Keys.ControlKey) Then
             m_bCtrlMode = True
         End If
