@@ -81,7 +81,7 @@ Partial Public Class QuickMapPolyEdit
             SetMapCursorForCurrentMode()
         End If
 
-        If e.KeyCode = Keys.ControlKey AndAlso e.KeyValue = CInt(Keys.ControlKey) Then
+        If e.KeyCode = Keys.ControlKey Then
             m_bCtrlMode = True
         End If
 
@@ -151,7 +151,7 @@ Partial Public Class QuickMapPolyEdit
             SetMapCursorForCurrentMode()
         End If
 
-        If e.KeyCode = Keys.ControlKey AndAlso e.KeyValue = CInt(Keys.ControlKey) Then
+        If e.KeyCode = Keys.ControlKey Then
             m_bCtrlMode = False
         End If
 
