@@ -276,11 +276,7 @@ Public Class AppData
         'remove from list if present
         For nIndex = 0 To m_DefaultServers.Count - 1
             If CStr(m_DefaultServers.Item(nIndex)) = szServer Then
-                If nIndex > 0 Then
-                    m_DefaultServers.RemoveAt(nIndex)
-                Else
-                    Exit For
-                End If
+                m_DefaultServers.RemoveAt(nIndex)
                 Exit For
             End If
         Next

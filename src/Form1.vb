@@ -172,6 +172,7 @@ Public Class Form1
         FORM.m_AppData = m_AppData
         FORM.m_bDoParsley = False
         FORM.ShowDialog(Me)
+        FORM.Dispose()
         Return FORM.m_bSuccess
     End Function
 
@@ -253,13 +254,18 @@ Public Class Form1
 
         Dim nShapeCount_Displayed As Integer
 
-        ' A negative ID clears every county row to "-" and resets the row color to white.
+        ' A negative ID clears every county row to "-" and resets the row color to white, or to the
+        ' migration color.
         If nMemberID < 0 Then
             For Each LVI In ListViewCounty.Items
                 DR = LVI.Tag
                 LVI.SubItems(2).Text = "-"
                 LVI.SubItems(3).Text = "-"
-                LVI.BackColor = Color.White
+                If m_AppData.IsMigrationCounty(String.Format("{0}{1}", DR("st"), DR("co"))) Then
+                    LVI.BackColor = m_CountyMigrationListviewItemColor
+                Else
+                    LVI.BackColor = Color.White
+                End If
             Next
             For Each COL As ColumnHeader In ListViewCounty.Columns
                 COL.Width = -2
@@ -660,6 +666,7 @@ Public Class Form1
                     MsgBox(String.Format("Warning: Failed to release county lock.{0}You may have to wait 10 minutes for it to time out.{0}{0}Info: {1}", vbCrLf, szMessage), MsgBoxStyle.OKOnly Or MsgBoxStyle.Information, "Member Polygon Maintenance")
 
                     If m_AppData.IsMigrationCounty(szCountyKey) Then m_AppData.SwitchToMainServer()
+                    FORM.Dispose()
                     Return
                 End If
             End If
@@ -965,9 +972,10 @@ GRIDS_AGAIN2:
         Catch ex As Exception
             MsgBox(String.Format("Failed to get grid statistics:{0}{0}{1}", vbCrLf, ex.Message), MsgBoxStyle.OKOnly Or MsgBoxStyle.Information)
             Return
+        Finally
+            Me.Cursor = Cursors.Default
         End Try
 
-        Me.Cursor = Cursors.Default
         UpdateUI()
 
     End Sub

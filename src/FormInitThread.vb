@@ -194,7 +194,7 @@ Public Class FormInitThread
             ' its own message.
             If szData Is Nothing OrElse szData.Length = 0 OrElse szData.StartsWith("ERR") Then
                 If szData IsNot Nothing AndAlso szData.StartsWith("ERR") Then
-                    m_InitParam.m_AppData.m_szLastError = "Error Loading County Polygons: " & szErr
+                    m_InitParam.m_AppData.m_szLastError = "Error Loading County Polygons: " & szData
                 Else
                     m_InitParam.m_AppData.m_szLastError = "Error Loading County Polygons (No Data)"
                 End If

@@ -83,7 +83,8 @@ Public Class FormLoadDataThread
         ' Zero rows and more than one row both stop the load.
         If (nGridMeshQueryValue <> 1) Then
             ' This message box is shown from the worker thread.
-            MsgBox(String.Format("Error: Member Code '{0}' No Longer Exists", m_Param.m_szMemberCode), MsgBoxStyle.ApplicationModal Or MsgBoxStyle.OkOnly Or MsgBoxStyle.Exclamation, "Member Polygon Maintenance")
+            m_szLastError = String.Format("Error: Member Code '{0}' No Longer Exists", m_Param.m_szMemberCode)
+            MsgBox(m_szLastError, MsgBoxStyle.ApplicationModal Or MsgBoxStyle.OkOnly Or MsgBoxStyle.Exclamation, "Member Polygon Maintenance")
             Return False
         End If
 

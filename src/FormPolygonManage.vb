@@ -193,6 +193,8 @@ Public Class FormPolygonManage
         MAKE_MODIFICATIONS = 0 ' POLYGONS MODIFIED
 
         Dim LVI As ListViewItem
+        ' A polygon changed by one row keeps out of the rows after it, whose dates it may now have.
+        Dim htModified As New Hashtable
         ' One MODS object is reused for every row. Its flags are read right after SetAttributes
         ' loads that row.
         For Each LVI In ListView_Effective.Items
@@ -220,7 +222,7 @@ Public Class FormPolygonManage
                     End If
 
                     Dim szBIRTHDEATH = String.Format("{0},{1}", szBIRTH, szDEATH)
-                    If (szLVI_BIRTHDEATH = szBIRTHDEATH) Then
+                    If (szLVI_BIRTHDEATH = szBIRTHDEATH) And Not htModified.ContainsKey(DE.Key) Then
                         Dim bPolygonModified As Boolean = False
                         If (MODS.m_bSetNewEffectiveDate) Then
                             If (MODS.m_bNewEffectiveDateIsNow) Then
@@ -245,7 +247,7 @@ Public Class FormPolygonManage
                             bPolygonModified = True
                         End If
                         ' Each polygon counts once even when both its dates change.
-                        If (bPolygonModified = True) Then MAKE_MODIFICATIONS += 1
+                        If (bPolygonModified = True) Then MAKE_MODIFICATIONS += 1 : htModified(DE.Key) = True
                     End If
                 Next
             End If

@@ -45,8 +45,8 @@ Public Class SelectionAttributeModification
             If m_bNewEffectiveDateIsNow = True Then
                 szNewEffectiveDate = EFFECTIVE_NOW
             Else
-                ' 12-hour time with AM/PM, read back by Date.Parse under the current culture.
-                szNewEffectiveDate = m_dtNewEffectiveDate.ToString("yyyy-MM-dd hh:mm tt")
+                ' 24-hour time, read back by Date.Parse under any culture.
+                szNewEffectiveDate = m_dtNewEffectiveDate.ToString("yyyy-MM-dd HH:mm")
             End If
         Else
             szNewEffectiveDate = NO_CHANGE
@@ -56,7 +56,7 @@ Public Class SelectionAttributeModification
             If m_bNewExpiresDateIsNever = True Then
                 szNewExpiresDate = NEVER_EXPIRES
             Else
-                szNewExpiresDate = m_dtNewExpiresDate.ToString("yyyy-MM-dd hh:mm tt")
+                szNewExpiresDate = m_dtNewExpiresDate.ToString("yyyy-MM-dd HH:mm")
             End If
         Else
             szNewExpiresDate = NO_CHANGE

@@ -34,7 +34,7 @@ Public Class UtcTime
         End Get
         Set(ByVal Value As SystemTime)
             ' The value is taken as UTC, not local time.
-            SetSystemTime(Value)
+            If Not SetSystemTime(Value) Then Throw New System.ComponentModel.Win32Exception()
         End Set
     End Property
     ''' <summary>

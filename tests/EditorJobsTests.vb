@@ -142,6 +142,34 @@ Public Class EditorJobsTests
         Assert.Equal(dtNow, main.m_dtBirth)
         Assert.Equal(#3/1/2041 2:30:00 PM#, main.m_dtDeath)
         Assert.True(substation.m_bModified And main.m_bModified)
+
+        ' Two rows trade their expiry dates, one in the afternoon, where the culture has no AM/PM
+        ' designators: each polygon takes its own row's change, once.
+        data = ServerJobsTests.Load(m_App, "OHE01", 1)
+        Dim culture As Globalization.CultureInfo = CType(Globalization.CultureInfo.InvariantCulture.Clone(), Globalization.CultureInfo)
+        culture.DateTimeFormat.AMDesignator = ""
+        culture.DateTimeFormat.PMDesignator = ""
+        Dim previous As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = culture
+        Try
+            Using dlg As New FormPolygonManage
+                dlg.m_Data = data
+                dlg.m_GS_EffectiveNow = dtNow
+                dlg.Show()
+                For Each row As Windows.Forms.ListViewItem In dlg.ListView_Effective.Items
+                    Dim m As New SelectionAttributeModification(dtNow)
+                    m.m_bSetNewExpiresDate = True
+                    m.m_bNewExpiresDateIsNever = row.SubItems(1).Text <> SelectionAttributeModification.NEVER_EXPIRES
+                    m.m_dtNewExpiresDate = #6/30/2030 2:30:00 PM#
+                    m.GetAttributes(row.SubItems(2).Text, row.SubItems(3).Text)
+                Next
+                Assert.Equal(2, dlg.MAKE_MODIFICATIONS())
+            End Using
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = previous
+        End Try
+        Assert.Equal(#6/30/2030 2:30:00 PM#, CType(data.m_MemberPoly(1L), PolygonSelection).m_dtDeath)
+        Assert.Equal(2050, CType(data.m_MemberPoly(2L), PolygonSelection).m_dtDeath.Year)
     End Sub
 
     <Fact>
