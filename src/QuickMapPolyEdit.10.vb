@@ -11,7 +11,7 @@ Partial Public Class QuickMapPolyEdit
     ''' Left press in Move mode starts a zoom box; in PolygonEdit a left press grabs the vertex
     ''' under the pointer unless Ctrl mode is on.
     ''' </summary>
-    Private Sub Map_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Map.MouseDown
+    Friend Sub Map_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Map.MouseDown
         Dim i As Integer
         Dim v As Integer
 
@@ -347,7 +347,7 @@ Partial Public Class QuickMapPolyEdit
                         Exit Sub
                     End If
 
-                    m_StatusBarPanel_Info.Text = "Area= " & Format(dArea, "#0.00 sq mi  ") & Format(dArea * 27878288, "##,###,##0 sq ft") & "  (" & CStr(poResult.ToMapPoints.Points.Length) & " pts)"
+                    m_StatusBarPanel_Info.Text = "Area= " & Format(dArea, "#0.00 sq mi  ") & Format(dArea * 27878400, "##,###,##0 sq ft") & "  (" & CStr(poResult.ToMapPoints.Points.Length) & " pts)"
 
                     Dim myQuickMapPolygonAdd As New QuickMapPolygonAdd()
                     myQuickMapPolygonAdd.m_bNewPoly = True 'Flag that we are in add polygon mode (passed into QuickMapPolygonAdd)
@@ -365,6 +365,7 @@ Partial Public Class QuickMapPolyEdit
                     myQuickMapPolygonAdd.m_szDefaultRemarks = m_szDefaultRemarks
 
                     Dim result As DialogResult = myQuickMapPolygonAdd.ShowDialog(Me)
+                    myQuickMapPolygonAdd.Dispose()
 
                     'Add new polygon to m_MemberPoly
                     If result = Windows.Forms.DialogResult.OK Then
@@ -400,6 +401,8 @@ Partial Public Class QuickMapPolyEdit
                     Map.Refresh()
                     Exit Sub
                 Else
+                    ' A press without a drag leaves its one point out of the next stroke.
+                    m_PolyWorkArea = New Collection
                     Exit Sub
                 End If
             Else

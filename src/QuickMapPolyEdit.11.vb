@@ -367,7 +367,7 @@ Partial Public Class QuickMapPolyEdit
         Dim PolySelector As FormPolygonSelection = New FormPolygonSelection
         PolySelector.m_Polygons = NEW_POLYS
         Dim DR As DialogResult = PolySelector.ShowDialog(Me)
-        If DR = Windows.Forms.DialogResult.Cancel Then Return Nothing
+        If DR = Windows.Forms.DialogResult.Cancel Then PolySelector.Dispose() : Return Nothing
 
         '-- Return User Chosen Polygon...
         Dim PolySel As PolygonSelection = PolySelector.m_PolygonSelection

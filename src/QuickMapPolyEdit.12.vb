@@ -136,9 +136,12 @@ Partial Public Class QuickMapPolyEdit
                             ' the hatch fills only the land between outer rings and holes.
                             outRegion.Xor(inPath)
 
-                            oGraphics.DrawPath(New Pen(System.Drawing.Color.Red, 3.0!), outPath)
-                            oGraphics.DrawPath(New Pen(System.Drawing.Color.Red, 3.0!), inPath)
-                            oGraphics.FillRegion(New HatchBrush(System.Drawing.Drawing2D.HatchStyle.Percent10, Drawing.Color.Red, System.Drawing.Color.Transparent), outRegion)
+                            Dim penPlace As New Pen(System.Drawing.Color.Red, 3.0!)
+                            Dim brushPlace As New HatchBrush(System.Drawing.Drawing2D.HatchStyle.Percent10, Drawing.Color.Red, System.Drawing.Color.Transparent)
+                            oGraphics.DrawPath(penPlace, outPath)
+                            oGraphics.DrawPath(penPlace, inPath)
+                            oGraphics.FillRegion(brushPlace, outRegion)
+                            penPlace.Dispose() : brushPlace.Dispose() : outPath.Dispose() : inPath.Dispose() : outRegion.Dispose()
 
                         Next
 
@@ -170,9 +173,9 @@ Partial Public Class QuickMapPolyEdit
         'draw a buffer yellow circle to show the near area
         Dim oGraphics As Graphics
         oGraphics = Map.CreateGraphics
-        oGraphics.DrawPolygon( _
-            New System.Drawing.Pen(Drawing.Color.Yellow, 1.0!), _
-            oPoly.Parts.Part(0).ToPixPointF(m_MapCoords))
+        Dim penCircle As New System.Drawing.Pen(Drawing.Color.Yellow, 1.0!)
+        oGraphics.DrawPolygon(penCircle, oPoly.Parts.Part(0).ToPixPointF(m_MapCoords))
+        penCircle.Dispose()
 
         ' Each reply element after "OK" is one road crossing the 500 ft circle, with the requested
         ' fields joined by ':' in its name.
@@ -191,6 +194,7 @@ Partial Public Class QuickMapPolyEdit
             szaResult(0) <> "OK" OrElse _
             szaResult(1).Trim.Length <= 0 Then
             MsgBox("No nearby street(s) found!")
+            oGraphics.Dispose()
             Exit Sub
         End If
 
@@ -236,6 +240,7 @@ Partial Public Class QuickMapPolyEdit
 
         ' Unnamed streets get no address labels.
         If sFullName.Length = 0 Or sFullName = "noname" Or sFullName = "no name" Then
+            oGraphics.Dispose()
             Exit Sub
         End If
 
@@ -249,6 +254,7 @@ Partial Public Class QuickMapPolyEdit
         If szaResult.Length <= 1 OrElse _
             szaResult(0) <> "OK" OrElse _
             szaResult(1).Trim.Length <= 0 Then
+            oGraphics.Dispose()
             Exit Sub
         End If
 
@@ -269,10 +275,9 @@ Partial Public Class QuickMapPolyEdit
 
             szArray = oShape.Name.Split(New Char() {":"c})
             ' The label is the lower of the left/right from-addresses, then "-", then the higher
-            ' of the left/right to-addresses. These comparisons are made on the text, not on
-            ' numbers.
-            szDisplay = CStr(IIf(szArray(0) < szArray(2), szArray(0), szArray(2))) & "-" & _
-                        CStr(IIf(szArray(1) > szArray(3), szArray(1), szArray(3)))
+            ' of the left/right to-addresses. These comparisons are made on the numbers.
+            szDisplay = CStr(IIf(Val(szArray(0)) < Val(szArray(2)), szArray(0), szArray(2))) & "-" & _
+                        CStr(IIf(Val(szArray(1)) > Val(szArray(3)), szArray(1), szArray(3)))
 
             oFont = New Font("Arial", 8, FontStyle.Bold)
             size = New SizeF(0, 0)
@@ -296,6 +301,7 @@ Partial Public Class QuickMapPolyEdit
             m_Blocks.Add(oBlock)
 
         Next
+        oGraphics.Dispose()
 
         Map.Refresh()
 
@@ -313,12 +319,14 @@ Partial Public Class QuickMapPolyEdit
                 ' Three blinks of 250 ms on and 250 ms off hold the UI thread for 1.5 s. The point
                 ' blinks below add 0.6 s more. Each Refresh wipes the cyan path that was drawn
                 ' straight on the control.
+                Dim penFlash As New Pen(Color.Cyan, 4.0!)
                 For i = 1 To 3
-                    g.DrawPath(New Pen(Color.Cyan, 4.0!), m_FlashLn)
+                    g.DrawPath(penFlash, m_FlashLn)
                     System.Threading.Thread.Sleep(250)
                     Me.Map.Refresh()
                     System.Threading.Thread.Sleep(250)
                 Next i
+                penFlash.Dispose()
             End If
         End If
 
@@ -326,12 +334,14 @@ Partial Public Class QuickMapPolyEdit
             If m_FlashPt.PointCount > 0 Then
                 Dim i As Integer
 
+                Dim penFlash As New Pen(Color.Cyan, 3.0!)
                 For i = 1 To 3
-                    g.DrawPath(New Pen(Color.Cyan, 3.0!), m_FlashPt)
+                    g.DrawPath(penFlash, m_FlashPt)
                     System.Threading.Thread.Sleep(100)
                     Me.Map.Refresh()
                     System.Threading.Thread.Sleep(100)
                 Next i
+                penFlash.Dispose()
             End If
         End If
 
@@ -460,9 +470,9 @@ Partial Public Class QuickMapPolyEdit
 
 
             ' fPolyArea was taken before any small-area buffer, so the area shown is the drawn
-            ' area while the point count is that of the polygon to be saved. 27878288 is 5280 *
+            ' area while the point count is that of the polygon to be saved. 27878400 is 5280 *
             ' 5280, the square feet in a square mile.
-            m_StatusBarPanel_Info.Text = "Area= " & Format(fPolyArea, "#0.000 sq mi  ") & Format((fPolyArea * 27878288.0#), "##,###,##0 sq ft") & "  (" & CStr(oNewPoly.ToMapPoints.Points.Length) & " pts)"
+            m_StatusBarPanel_Info.Text = "Area= " & Format(fPolyArea, "#0.000 sq mi  ") & Format((fPolyArea * 27878400.0#), "##,###,##0 sq ft") & "  (" & CStr(oNewPoly.ToMapPoints.Points.Length) & " pts)"
 
             'check to see if poly is inside of boundary
             If Not Me.m_Data.m_CountyPolygon.Intersects(oNewPoly) Then
@@ -488,6 +498,7 @@ Partial Public Class QuickMapPolyEdit
 
             frmAdd.m_szDefaultRemarks = Me.m_szDefaultRemarks
             frmResult = frmAdd.ShowDialog(Me)
+            frmAdd.Dispose()
 
             If frmResult = System.Windows.Forms.DialogResult.OK Then
                 Dim oPolyList As New ArrayList
@@ -593,7 +604,7 @@ Partial Public Class QuickMapPolyEdit
                 Exit Sub
             End If
 
-            m_StatusBarPanel_Info.Text = "Area= " & Format(fPolyArea, "#0.00 sq mi  ") & Format((fPolyArea * 27878288.0#), "##,###,##0 sq ft") & "  (" & CStr(oNewPoly.ToMapPoints.Points.Length) & " pts)"
+            m_StatusBarPanel_Info.Text = "Area= " & Format(fPolyArea, "#0.00 sq mi  ") & Format((fPolyArea * 27878400.0#), "##,###,##0 sq ft") & "  (" & CStr(oNewPoly.ToMapPoints.Points.Length) & " pts)"
 
             Dim frmAdd As QuickMapPolygonAdd
             Dim frmResult As System.Windows.Forms.DialogResult
@@ -611,6 +622,7 @@ Partial Public Class QuickMapPolyEdit
 
             frmAdd.m_szDefaultRemarks = Me.m_szDefaultRemarks
             frmResult = frmAdd.ShowDialog(Me)
+            frmAdd.Dispose()
 
             If frmResult = System.Windows.Forms.DialogResult.OK Then
                 Dim oPolyList As New ArrayList

@@ -304,7 +304,7 @@ Partial Public Class QuickMapPolyEdit
         Dim F As New QuickMapSearchStreets
         F.m_Param = m_StreetSearchParam
         F.ShowDialog(Me)
-
+        F.Dispose()
 
         'Get the Results
         ListBoxStreetSearch.Items.Clear()
@@ -410,7 +410,7 @@ Partial Public Class QuickMapPolyEdit
         Dim F As New QuickMapSearchStreets
         F.m_Param = m_StreetSearchParam
         F.ShowDialog(Me)
-
+        F.Dispose()
 
         'Get the Results
         ListBoxStreetSearch.Items.Clear()
@@ -493,9 +493,9 @@ Partial Public Class QuickMapPolyEdit
             End If
             Exit Sub
         End If
-        ' The list box text is the collection key, because both were set from lin.Name when the
-        ' results were loaded.
-        Dim lin As MapLine = CType(m_StreetsList(szStreet), MapLine)
+        ' The list box text of a street is the collection key, because both were set from lin.Name
+        ' when the results were loaded; an address entry has no line.
+        Dim lin As MapLine = If(m_StreetsList.Contains(szStreet), CType(m_StreetsList(szStreet), MapLine), Nothing)
 
         If lin Is Nothing Then Exit Sub
 

@@ -122,10 +122,10 @@ Partial Public Class QuickMapPolyEdit
                 ' A Nothing Points means the two lines do not cross, and the pair is skipped
                 ' without highlighting.
                 If Not Intersections.Points Is Nothing Then
-                    Street.Pen = New Pen(Color.MediumSeaGreen, 3)
+                    If Street.Pen Is Nothing Then Street.Pen = New Pen(Color.MediumSeaGreen, 3)
                     m_AllOfStreet.Add(Street)
 
-                    Cross.Pen = New Pen(Color.Green, 3)
+                    If Cross.Pen Is Nothing Then Cross.Pen = New Pen(Color.Green, 3)
                     m_AllOfCross.Add(Cross)
 
                     For Each Intersection In Intersections.Points
@@ -420,6 +420,7 @@ Partial Public Class QuickMapPolyEdit
         frmPost.m_Data = Me.m_Data
 
         frmPost.ShowDialog(Me)
+        frmPost.Dispose()
 
         'remove all Modified == False that have modifiedBeforeID != 0 after pushed
         NeedToDeleteSomething = True
@@ -552,6 +553,7 @@ Partial Public Class QuickMapPolyEdit
         Next
 
         frmLegend.ShowDialog(Me)
+        frmLegend.Dispose()
 
 
     End Sub

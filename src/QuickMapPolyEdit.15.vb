@@ -47,6 +47,7 @@ Partial Public Class QuickMapPolyEdit
         dlg.m_Color_Expired_Polygon = m_Pen_Expired_Poly.Color
 
         dlg.ShowDialog(Me)
+        dlg.Dispose()
 
     End Sub
 
@@ -134,6 +135,7 @@ Partial Public Class QuickMapPolyEdit
         dlgPrintPreview.Document = PrintDocument_PrintImage
         dlgPrintPreview.WindowState = FormWindowState.Maximized
         dlgPrintPreview.ShowDialog(Me)
+        dlgPrintPreview.Dispose()
 
     End Sub
 
@@ -328,6 +330,7 @@ Partial Public Class QuickMapPolyEdit
         dlgPrintPreview.Height = rcScreen.Height - (dlgVertInset * 2)
         dlgPrintPreview.StartPosition = FormStartPosition.CenterParent
         dlgPrintPreview.ShowDialog(Me)
+        dlgPrintPreview.Dispose()
 
     End Sub
 
@@ -463,8 +466,8 @@ Partial Public Class QuickMapPolyEdit
         Next
         longestGridName += 2
         ' Name columns per row come from an 82-character line. For example, a longest name of 8
-        ' gives 10 with padding, 82 \ 10 = 8, minus 1 = 7 columns.
-        nGridSize = (82 \ longestGridName) - 1
+        ' gives 10 with padding, 82 \ 10 = 8, minus 1 = 7 columns; a long name still gets one.
+        nGridSize = Math.Max((82 \ longestGridName) - 1, 1)
 
         sizeText_Header = e.Graphics.MeasureString(New String("A"c, longestGridName), printFont)
         cxGridName = sizeText_Header.Width

@@ -247,12 +247,16 @@ Partial Public Class QuickMapPolyEdit
     MsgBox(szOutput, MsgBoxStyle.Information)
 
     ' Overwrites the file each run, one grid name per line, in Hashtable order, not sorted.
-    Dim sw As New System.IO.StreamWriter("C:\GRIDS.TXT", False)
-    For Each current In hs
-      poly = CType(current.Value, PolyMap.MapPoly)
-      sw.WriteLine(poly.Name)
-    Next
-    sw.Close()
+    Try
+      Using sw As New System.IO.StreamWriter("C:\GRIDS.TXT", False)
+        For Each current In hs
+          poly = CType(current.Value, PolyMap.MapPoly)
+          sw.WriteLine(poly.Name)
+        Next
+      End Using
+    Catch ex As Exception
+      MsgBox(ex.Message)
+    End Try
 
   End Sub
 

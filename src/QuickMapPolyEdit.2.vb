@@ -84,7 +84,7 @@ Partial Public Class QuickMapPolyEdit
     ''' </summary>
     Private m_Highlighted As Collection = New Collection()
     Private m_StreetsList As Collection = New Collection()
-    Private m_Blocks As Collection = New Collection()
+    Friend m_Blocks As Collection = New Collection()
     Private m_Intersection_Points As Collection = New Collection()
     Private m_AllOfStreet As Collection = New Collection()
     Private m_AllOfCross As Collection = New Collection()

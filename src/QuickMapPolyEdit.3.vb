@@ -113,8 +113,7 @@ Partial Public Class QuickMapPolyEdit
         StatusBar.Panels.Add(m_StatusBarPanel_Altitude)
 
         m_StatusBarPanel_PS.Width = 128
-        ' The count shown here is m_MemberGrids, even though the label reads "Poly".
-        m_StatusBarPanel_PS.Text = String.Format("Poly: {0}", m_Data.m_MemberGrids.Count)
+        m_StatusBarPanel_PS.Text = String.Format("Poly: {0}", m_Data.m_MemberPoly.Count)
         m_StatusBarPanel_PS.Alignment = System.Windows.Forms.HorizontalAlignment.Center
         m_StatusBarPanel_PS.ToolTipText = "Polygon Count"
         StatusBar.Panels.Add(m_StatusBarPanel_PS)

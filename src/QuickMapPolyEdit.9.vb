@@ -47,7 +47,7 @@ Partial Public Class QuickMapPolyEdit
     ''' Shows the cursor's latitude/longitude, then updates the rubber-band lines, lengths and
     ''' cursor for the current mode.
     ''' </summary>
-    Private Sub Map_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Map.MouseMove
+    Friend Sub Map_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Map.MouseMove
 
         Dim MapDblLat As Double
         Dim MapDblLon As Double
@@ -152,11 +152,13 @@ Partial Public Class QuickMapPolyEdit
                     ' the committed edges are redrawn on every move.
                     Dim IBMGraphics As Graphics
                     IBMGraphics = Map.CreateGraphics
+                    Dim penLine As New Pen(System.Drawing.Color.Red, 3)
                     For i = 1 To m_PolyWorkArea.Count - 1
                         ptCur = m_PolyWorkArea.Item(i)
                         ptLast = m_PolyWorkArea.Item(i + 1)
-                        IBMGraphics.DrawLine(New Pen(System.Drawing.Color.Red, 3), ptCur, ptLast)
+                        IBMGraphics.DrawLine(penLine, ptCur, ptLast)
                     Next
+                    penLine.Dispose()
                     IBMGraphics.Dispose()
                 End If
 
@@ -229,6 +231,8 @@ Partial Public Class QuickMapPolyEdit
                 '>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>>
 
                 If (m_PolyWorkArea.Count > 1) Then
+                    ' An open line's total starts from the live segment to the cursor.
+                    fTotLen = Math.Round(New PolyMap.MapLineSegment(ptCur, ptLast, Me.m_MapCoords, "").LengthInMiles, 3)
 
                     For i = 1 To m_PolyWorkArea.Count - 1
                         objSegment = New PolyMap.MapLineSegment(m_PolyWorkArea.Item(i), m_PolyWorkArea.Item(i + 1), Me.m_MapCoords, "")
@@ -243,11 +247,13 @@ Partial Public Class QuickMapPolyEdit
                 If (m_PolyWorkArea.Count > 1) Then
                     Dim IBMGraphics As Graphics
                     IBMGraphics = Map.CreateGraphics
+                    Dim penLine As New Pen(System.Drawing.Color.Red, 3)
                     For i = 1 To m_PolyWorkArea.Count - 1
                         ptCur = m_PolyWorkArea.Item(i)
                         ptLast = m_PolyWorkArea.Item(i + 1)
-                        IBMGraphics.DrawLine(New Pen(System.Drawing.Color.Red, 3), ptCur, ptLast)
+                        IBMGraphics.DrawLine(penLine, ptCur, ptLast)
                     Next
+                    penLine.Dispose()
                     IBMGraphics.Dispose()
                 End If
 
@@ -398,11 +404,13 @@ Partial Public Class QuickMapPolyEdit
                 If (m_Measures.Count > 1) Then
                     Dim IBMGraphics As Graphics
                     IBMGraphics = Map.CreateGraphics
+                    Dim penLine As New Pen(System.Drawing.Color.Yellow, 3)
                     For i = 1 To m_Measures.Count - 1
                         pt1 = m_Measures.Item(i)
                         pt2 = m_Measures.Item(i + 1)
-                        IBMGraphics.DrawLine(New Pen(System.Drawing.Color.Yellow, 3), pt1, pt2)
+                        IBMGraphics.DrawLine(penLine, pt1, pt2)
                     Next
+                    penLine.Dispose()
                     IBMGraphics.Dispose()
                 End If
 
@@ -470,7 +478,9 @@ Partial Public Class QuickMapPolyEdit
                     Dim fLineLength As Single, fTotLineLength As Single
 
                     IBMGraphics = Map.CreateGraphics
-                    IBMGraphics.DrawLine(New Pen(System.Drawing.Color.Red, 3), m_ptDrawLast, ptScreen)
+                    Dim penLine As New Pen(System.Drawing.Color.Red, 3)
+                    IBMGraphics.DrawLine(penLine, m_ptDrawLast, ptScreen)
+                    penLine.Dispose()
                     IBMGraphics.Dispose()
 
                     Dim oSegment As PolyMap.MapLineSegment = New PolyMap.MapLineSegment(m_PolyWorkArea.Item(1), ptScreen, Me.m_MapCoords, "")
@@ -509,7 +519,9 @@ Partial Public Class QuickMapPolyEdit
                     Dim fLineLength As Single, fTotLineLength As Single
 
                     IBMGraphics = Map.CreateGraphics
-                    IBMGraphics.DrawLine(New Pen(System.Drawing.Color.Red, 3), m_ptDrawLast, ptScreen)
+                    Dim penLine As New Pen(System.Drawing.Color.Red, 3)
+                    IBMGraphics.DrawLine(penLine, m_ptDrawLast, ptScreen)
+                    penLine.Dispose()
                     IBMGraphics.Dispose()
 
                     Dim oSegment As PolyMap.MapLineSegment = New PolyMap.MapLineSegment(m_PolyWorkArea.Item(1), ptScreen, Me.m_MapCoords, "")
@@ -518,7 +530,8 @@ Partial Public Class QuickMapPolyEdit
 
                     If (m_PolyWorkArea.Count > 1) Then
                         Dim i As Integer
-                        fTotLineLength = fLineLength
+                        ' An open line has no closing edge: the total is its drawn segments alone.
+                        fTotLineLength = 0
                         For i = 1 To m_PolyWorkArea.Count - 1
                             oSegment = New PolyMap.MapLineSegment(m_PolyWorkArea.Item(i), m_PolyWorkArea.Item(i + 1), Me.m_MapCoords, "")
                             fTotLineLength += Math.Round((oSegment.LengthInMiles), 3)

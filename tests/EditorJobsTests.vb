@@ -108,6 +108,60 @@ Public Class EditorJobsTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The pointer put on a pixel of the map, where the mouse handlers read it, and the handler
+    ''' called; a handler given Nothing is only pointed at.
+    ''' </summary>
+    Private Shared Sub MouseAt(ByVal qmp As QuickMapPolyEdit, ByVal x As Integer, ByVal y As Integer, ByVal handler As Windows.Forms.MouseEventHandler)
+        Windows.Forms.Cursor.Position = qmp.Map.PointToScreen(New Drawing.Point(x, y))
+        If handler IsNot Nothing Then handler(qmp.Map, New Windows.Forms.MouseEventArgs(Windows.Forms.MouseButtons.Left, 1, x, y, 0))
+    End Sub
+
+    <Fact>
+    Public Sub DrawToolsMeasureAnOpenLineByItsSegmentsAndStartAfterAStrayPress()
+        Using qmp As QuickMapPolyEdit = Editor(True)
+            Dim miles = Function(x1 As Integer, y1 As Integer, x2 As Integer) New MapLineSegment(New Drawing.Point(x1, y1), New Drawing.Point(x2, 100), qmp.m_MapCoords, "").LengthInMiles
+            Dim shown = Function(szLabel As String) Double.Parse(Text.RegularExpressions.Regex.Match(qmp.StatusBar.Panels(0).Text, szLabel & "= ([0-9.]+) mi").Groups(1).Value, Globalization.CultureInfo.InvariantCulture)
+
+            ' P-Line: points clicked at x 100 and 200, the pointer at 300.
+            qmp.btnPolyAddLine.PerformClick()
+            MouseAt(qmp, 100, 100, Nothing) : qmp.Map_Click(qmp.Map, EventArgs.Empty)
+            MouseAt(qmp, 200, 100, Nothing) : qmp.Map_Click(qmp.Map, EventArgs.Empty)
+            MouseAt(qmp, 300, 100, AddressOf qmp.Map_MouseMove)
+            Assert.Equal(miles(100, 100, 300), shown("Total"), 2)
+
+            ' L-Draw: a stroke from x 100 through 200 to 300.
+            qmp.btnPolyAddDrawLine.PerformClick()
+            MouseAt(qmp, 100, 100, AddressOf qmp.Map_MouseDown)
+            MouseAt(qmp, 200, 100, AddressOf qmp.Map_MouseMove)
+            MouseAt(qmp, 300, 100, AddressOf qmp.Map_MouseMove)
+            Assert.Equal(miles(100, 100, 300), shown("Total"), 2)
+
+            ' P-Draw: a press and release without a drag, then a stroke from x 100 to 200.
+            qmp.btnPolyAddDraw.PerformClick()
+            MouseAt(qmp, 100, 300, AddressOf qmp.Map_MouseDown)
+            MouseAt(qmp, 100, 300, AddressOf qmp.Map_MouseUp)
+            MouseAt(qmp, 100, 100, AddressOf qmp.Map_MouseDown)
+            MouseAt(qmp, 200, 100, AddressOf qmp.Map_MouseMove)
+            Assert.Equal(miles(100, 100, 200), shown("From Start"), 2)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub IdentifyNamesTheNearestStreetAndLabelsTheAddressRangesOfItsBlocks()
+        Using qmp As QuickMapPolyEdit = Editor(True)
+            qmp.btnModeIdentify.PerformClick()
+            ClickAt(qmp, -83.0252, 40.015)
+            Assert.Contains(":High St:", qmp.StatusBar.Panels(0).Text)
+            ' The south block runs 1 to 99 on the left and 2 to 100 on the right.
+            Dim labels As New ArrayList
+            For Each bl As QuickMapPolyEdit.BlockLabels In qmp.m_Blocks
+                labels.Add(bl.text)
+            Next
+            Assert.Equal(New Object() {"1-100", "100-199"}, labels.ToArray())
+        End Using
+    End Sub
+
     <Fact>
     Public Sub ManagingByDatesChangesThePolygonsOfEachModifiedRow()
         Dim data As FormLoadDataParams = ServerJobsTests.Load(m_App, "OHE01", 1)

@@ -56,7 +56,7 @@ INSERT INTO [Layer_Shapes] ([layer], [state], [county], [number], [name], [quad]
 INSERT INTO [Layer_Shapes] ([layer], [state], [county], [line], [fullname], [fraddl], [toaddl], [fraddr], [toaddr], [cfcc2], [isalt], [strnum], [fename], [shape]) VALUES
   ('roads', 'OH', 'ASHWOOD', 1, 'Main St', 101, 199, 100, 198, 'A4', 'False', '', 'Main', '-83.05 40.025,-83.025 40.025'),
   ('roads', 'OH', 'ASHWOOD', 1, 'Main St', 201, 299, 200, 298, 'A4', 'False', '', 'Main', '-83.025 40.025,-83 40.025'),
-  ('roads', 'OH', 'ASHWOOD', 1, 'High St', 1, 99, 2, 98, 'A4', 'False', '', 'High', '-83.025 40,-83.025 40.025'),
+  ('roads', 'OH', 'ASHWOOD', 1, 'High St', 1, 99, 2, 100, 'A4', 'False', '', 'High', '-83.025 40,-83.025 40.025'),
   ('roads', 'OH', 'ASHWOOD', 1, 'High St', 101, 199, 100, 198, 'A4', 'False', '', 'High', '-83.025 40.025,-83.025 40.05'),
   ('roads', 'OH', 'ASHWOOD', 1, 'State Route 42', 1001, 1999, 1000, 1998, 'A3', 'False', '42', 'State Route 42', '-83.045 40.002,-83.01 40.048'),
   ('roads', 'OH', 'ASHWOOD', 1, 'SR 42', 1001, 1999, 1000, 1998, 'A3', 'True', '42', 'SR 42', '-83.045 40.002,-83.01 40.048'),
