@@ -42,7 +42,7 @@ Partial Public Class QuickMapPolyEdit
 
         thebitmap = New Bitmap(Map.Image)
         rectangle = New Rectangle(0, 0, thebitmap.Width, thebitmap.Height)
-        bitmapdata = thebitmap.LockBits(rectangle, Imaging.ImageLockMode.ReadOnly, thebitmap.PixelFormat)
+        bitmapdata = thebitmap.LockBits(rectangle, Imaging.ImageLockMode.ReadWrite, thebitmap.PixelFormat)
         ptr = bitmapdata.Scan0
         ' The byte count assumes four bytes per pixel and rows of exactly Width * 4 bytes.
         bytes = thebitmap.Width * thebitmap.Height * 4
@@ -64,7 +64,9 @@ Partial Public Class QuickMapPolyEdit
         'copy the RGB values back to the bitmap
         Marshal.Copy(rgbValues, 0, ptr, bytes)
         thebitmap.UnlockBits(bitmapdata)
+        Dim imgOld As Image = Map.Image
         Map.Image = thebitmap
+        imgOld.Dispose()
     End Sub
 
     Friend Sub btnJumpToOupsQuad_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnJumpToLorvemexQuad.Click

@@ -279,8 +279,9 @@ Partial Public Class QuickMapPolyEdit
                         oMx.RotateAt(nAngle, pt, MatrixOrder.Append)
 
                         Dim myGraphicsPath As New GraphicsPath(FillMode.Alternate)
-                        myGraphicsPath.AddString(szStreetName, New FontFamily("Arial"), oFontStyle, nFontSize, pt, StringFormat.GenericTypographic)
+                        myGraphicsPath.AddString(szStreetName, oFont.FontFamily, oFontStyle, nFontSize, pt, StringFormat.GenericTypographic)
                         myGraphicsPath.Transform(oMx)
+                        oMx.Dispose() : oFont.Dispose() : oSF.Dispose()
 
                         Dim bDrawThis As Boolean = True
                         Dim bMakeThick As Boolean = False
@@ -321,15 +322,19 @@ Partial Public Class QuickMapPolyEdit
                         End If
 
                         If bDrawThis Then
-                            gStreets.DrawPath(New Pen(Color.White, 2), myGraphicsPath)
+                            Dim penHalo As New Pen(Color.White, 2)
+                            gStreets.DrawPath(penHalo, myGraphicsPath)
+                            penHalo.Dispose()
                             gStreets.FillPath(pStreetGray, myGraphicsPath)
                             Dim objThis As New collider
                             objThis.name = szStreetName
                             objThis.rect = myGraphicsPath.GetBounds
                             aColliders.Add(objThis)
+                            myGraphicsPath.Dispose()
                             ' This leaves the segment loop, so each line gets at most one label.
                             Exit For
                         End If
+                        myGraphicsPath.Dispose()
 
                         ' Retries once, with the shortened name, only at altitude >= 1500, with
                         ' isalt=0, when the label was on the map and was not a repeat. bNoRoom
@@ -366,7 +371,6 @@ Partial Public Class QuickMapPolyEdit
                             bStop = True
                         Else
                             If bStop Then
-                                bStop = False
                                 Exit For
                             End If
                         End If
@@ -470,6 +474,8 @@ Partial Public Class QuickMapPolyEdit
             End Select
         Next
 
+        gStreets.Dispose()
+        If m_OrthoStreets IsNot Nothing Then m_OrthoStreets.Dispose()
         m_OrthoStreets = bmStreets
 
         '-------------------------
@@ -495,6 +501,7 @@ Partial Public Class QuickMapPolyEdit
 
         Marshal.Copy(rgbValues, 0, theImagePtr, imageBytesInt)
         imageStreets.UnlockBits(bmpData)
+        bmStreets.Dispose()
         m_OrthoStreets = imageStreets
 
     End Sub

@@ -127,6 +127,7 @@ Partial Public Class QuickMapPolyEdit
             ' The stream is left open because Image.FromStream needs it for as long as the image
             ' is used.
             srMapImageSr = New IO.MemoryStream(returnMapImage.ImageData)
+            If Not m_OrthoImage Is Nothing Then m_OrthoImage.Dispose()
             m_OrthoImage = Image.FromStream(srMapImageSr)
 
             ' This records the extent and zoom the ortho was fetched for, so it can be matched

@@ -82,6 +82,7 @@ Partial Public Class QuickMapPolyEdit
               p.Width = 4
             End If
             gOrthoStreetsNewStreetsLayer.DrawLines(p, oMapPoints.ToPixPointF(m_MapCoords))
+            p.Color = Color.Red
           Case Else : If nTempAltitude < 1000 Then
               p.Width = 7
             Else
@@ -244,9 +245,10 @@ Partial Public Class QuickMapPolyEdit
 
 
             Dim draw_path As New System.Drawing.Drawing2D.GraphicsPath(System.Drawing.Drawing2D.FillMode.Alternate)
-            draw_path.AddString(estreetfullname, New FontFamily(text_font_name), text_font_style, text_font_size, text_pos_rot, StringFormat.GenericTypographic)
+            draw_path.AddString(estreetfullname, text_font.FontFamily, text_font_style, text_font_size, text_pos_rot, StringFormat.GenericTypographic)
 
             draw_path.Transform(g2d_mat)
+            g2d_mat.Dispose() : text_font.Dispose() : oStringFormat.Dispose()
 
             Dim bAbleToDrawStreetName As Boolean = True
             Dim bFoundStreetNameCollision As Boolean = False
@@ -282,18 +284,23 @@ Partial Public Class QuickMapPolyEdit
 
             If bAbleToDrawStreetName Then
               ' A white 2 px outline under the black fill keeps the text readable over the roads.
-              gOrthoStreetsNewStreetsLayer.DrawPath(New Pen(Color.White, 2), draw_path)
+              Dim penHalo As New Pen(Color.White, 2)
+              gOrthoStreetsNewStreetsLayer.DrawPath(penHalo, draw_path)
+              penHalo.Dispose()
               gOrthoStreetsNewStreetsLayer.FillPath(label_brush, draw_path)
               Dim omapcollider As New collider
               omapcollider.name = estreetfullname
               omapcollider.rect = draw_path.GetBounds
               oMapPointsFromGraphics.Add(omapcollider)
+              draw_path.Dispose()
               ' Only one label is drawn per line, on the first segment where it fits.
               Exit For
             ElseIf bCanAttemptToDrawDegradedStreetName And (Not bFoundStreetNameCollision) And (Not bDrawDegraded) And CBool(IIf(nTempAltitude < 1500, 0, IIf(iOneWay = 0, 1, 0))) Then
+              draw_path.Dispose()
               estreetfullname = Proper(StreetRoot(estreetfullname))
               bDrawDegraded = True
             Else
+              draw_path.Dispose()
               Exit While
             End If
           End While
@@ -310,14 +317,13 @@ Partial Public Class QuickMapPolyEdit
         Dim estreetfullname_temp As String = estreetfullname
         estreetfullname = ""
         ' Shield text is the first run of digits, optionally followed by the listed letters or
-        ' '-'. For example, "I-95" gives "95". A shield is drawn only if that run reaches the end
-        ' of the name and has at most 4 characters, so "Route 9 North" gets none.
+        ' '-'. For example, "I-95" gives "95" and "Route 9 North" gives "9". A shield is drawn
+        ' only if that run has at most 4 characters.
         For Each c As Char In estreetfullname_temp
           If IsNumeric(c) OrElse (bBuildingValidStreetName And ("ABCDEFGHIJKLMNSTVWXY-".IndexOf(c) <> -1)) Then
             estreetfullname &= c
             bBuildingValidStreetName = True
           ElseIf bBuildingValidStreetName Then
-            bBuildingValidStreetName = False
             Exit For  'Exit out if found end of a valid highway shield name.
           End If
         Next
@@ -398,7 +404,10 @@ Partial Public Class QuickMapPolyEdit
                 Dim gp As New Drawing2D.GraphicsPath()
                 gp.AddString(estreetfullname, New FontFamily("Arial"), CInt(FontStyle.Bold), CSng(iconcptsize - 2), oPtPixF, StringFormat.GenericTypographic)
 
-                gOrthoStreetsNewStreetsLayer.DrawString(estreetfullname, New Font("Arial", iconcptsize, FontStyle.Bold), New SolidBrush(iconcolor), (oPtPixF.X + (iconemf.Width / 2) - gp.GetBounds.Width), oPtPixF.Y + (iconemf.Height / 4))
+                Dim fontShield As New Font("Arial", iconcptsize, FontStyle.Bold)
+                Dim brushShield As New SolidBrush(iconcolor)
+                gOrthoStreetsNewStreetsLayer.DrawString(estreetfullname, fontShield, brushShield, (oPtPixF.X + (iconemf.Width / 2) - gp.GetBounds.Width), oPtPixF.Y + (iconemf.Height / 4))
+                fontShield.Dispose() : brushShield.Dispose()
                 gp.Dispose()
                 ' Leaves the segment loop, so each line gets at most one shield.
                 Exit For
@@ -416,10 +425,12 @@ Partial Public Class QuickMapPolyEdit
 
             End While
           Next
+          iconemf.Dispose()
         End If '- if (bBuildingValidStreetName)
       End If 'ENDIF A1 A2 A3
     Next
 
+    gOrthoStreetsNewStreetsLayer.Dispose()
     ' The previous layer is disposed before the reference is replaced.
     If Not (m_OrthoStreetsNewStreetsLayer Is Nothing) Then
       m_OrthoStreetsNewStreetsLayer.Dispose()
@@ -430,7 +441,7 @@ Partial Public Class QuickMapPolyEdit
     ' The layer has no alpha channel, so it is copied into a new bitmap before alpha is edited.
     Dim oImage As Bitmap = New Bitmap(m_OrthoStreetsNewStreetsLayer)
     Dim oRectangle As Rectangle = New Rectangle(0, 0, oImage.Width, oImage.Height)
-    Dim oBitmapData As System.Drawing.Imaging.BitmapData = oImage.LockBits(oRectangle, System.Drawing.Imaging.ImageLockMode.ReadOnly, oImage.PixelFormat)
+    Dim oBitmapData As System.Drawing.Imaging.BitmapData = oImage.LockBits(oRectangle, System.Drawing.Imaging.ImageLockMode.ReadWrite, oImage.PixelFormat)
     Dim pScan0 As IntPtr = oBitmapData.Scan0
 
     ' Assumes 4 bytes per pixel, so each row is exactly Width * 4 bytes with no padding.
@@ -449,6 +460,7 @@ Partial Public Class QuickMapPolyEdit
     System.Runtime.InteropServices.Marshal.Copy(rgbvalues, 0, pScan0, numbytes)
     oImage.UnlockBits(oBitmapData)
 
+    m_OrthoStreetsNewStreetsLayer.Dispose()
     m_OrthoStreetsNewStreetsLayer = oImage
 
   End Sub

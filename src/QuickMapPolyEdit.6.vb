@@ -194,6 +194,7 @@ Partial Public Class QuickMapPolyEdit
 
                 ' A new rotated copy is built on every paint, so it is released here each time.
                 oimg.Dispose() : oimg = Nothing
+                ia.Dispose()
             End If
         End If
 
@@ -209,6 +210,7 @@ Partial Public Class QuickMapPolyEdit
             ia.SetColorKey(Color.Magenta, Color.Magenta, ColorAdjustType.Bitmap)
             e.Graphics.DrawImage(m_OrthoStreetsNewStreetsLayer, New rectangle(pt.X, pt.Y, m_OrthoStreetsNewStreetsLayer.Width, m_OrthoStreetsNewStreetsLayer.Height), _
                     2, 2, m_OrthoStreetsNewStreetsLayer.Width + 4, m_OrthoStreetsNewStreetsLayer.Height + 4, GraphicsUnit.Pixel, ia)
+            ia.Dispose()
         End If
     End Sub
     ''' <summary>

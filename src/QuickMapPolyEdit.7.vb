@@ -77,24 +77,26 @@ Partial Public Class QuickMapPolyEdit
             boolHideExpired = True
         End If
 
+        Dim penJump As New Pen(Color.IndianRed, 3)
         If m_ptJumpToLatLong.Name IsNot Nothing Then
             Dim center As PointF = m_ptJumpToLatLong.ToPixPointF(m_MapCoords)
             ' The crosshair arms reach 10 px each way from the jump point, giving a 20 px cross.
-            G.DrawLine(New Pen(Color.IndianRed, 3), center.X, center.Y - 10, center.X, center.Y + 10)
-            G.DrawLine(New Pen(Color.IndianRed, 3), center.X - 10, center.Y, center.X + 10, center.Y)
+            G.DrawLine(penJump, center.X, center.Y - 10, center.X, center.Y + 10)
+            G.DrawLine(penJump, center.X - 10, center.Y, center.X + 10, center.Y)
         End If
 
         If m_ptJumpToGrid.Name IsNot Nothing Then
             Dim centerGrid As PointF = m_ptJumpToGrid.ToPixPointF(m_MapCoords)
-            G.DrawLine(New Pen(Color.IndianRed, 3), centerGrid.X, centerGrid.Y - 10, centerGrid.X, centerGrid.Y + 10)
-            G.DrawLine(New Pen(Color.IndianRed, 3), centerGrid.X - 10, centerGrid.Y, centerGrid.X + 10, centerGrid.Y)
+            G.DrawLine(penJump, centerGrid.X, centerGrid.Y - 10, centerGrid.X, centerGrid.Y + 10)
+            G.DrawLine(penJump, centerGrid.X - 10, centerGrid.Y, centerGrid.X + 10, centerGrid.Y)
         End If
 
         If m_ptJumpToPoly.Name IsNot Nothing Then
             Dim centerPoly As PointF = m_ptJumpToPoly.ToPixPointF(m_MapCoords)
-            G.DrawLine(New Pen(Color.IndianRed, 3), centerPoly.X, centerPoly.Y - 10, centerPoly.X, centerPoly.Y + 10)
-            G.DrawLine(New Pen(Color.IndianRed, 3), centerPoly.X - 10, centerPoly.Y, centerPoly.X + 10, centerPoly.Y)
+            G.DrawLine(penJump, centerPoly.X, centerPoly.Y - 10, centerPoly.X, centerPoly.Y + 10)
+            G.DrawLine(penJump, centerPoly.X - 10, centerPoly.Y, centerPoly.X + 10, centerPoly.Y)
         End If
+        penJump.Dispose()
 
         'draw flags if any
         If (IsNothing(Me.Map.Image) = False) Then
@@ -105,11 +107,12 @@ Partial Public Class QuickMapPolyEdit
                 Dim ptF_1 As PointF = mp1.ToPixPointF(m_MapCoords)
                 ' Raised by 32 px so the icon sits above the point it marks.
                 G.DrawIcon(myFlag, CInt(ptF_1.X), CInt(ptF_1.Y - 32))
+                myFlag.Dispose()
                 ' Flag labels show only at altitude 1500 or lower.
                 If m_nAltitude <= 1500 Then
                     'shows at 32 mi elevation just inside range limit if zoom is at 88 width taModerate
                     'begins to be unreadable at this range
-                    G.DrawString(mp1.Name.Trim, m_FontFlags, New SolidBrush(Color.Black), ptF_1.X + 6, ptF_1.Y - 14)
+                    G.DrawString(mp1.Name.Trim, m_FontFlags, Brushes.Black, ptF_1.X + 6, ptF_1.Y - 14)
                 End If
             Next
         End If
@@ -528,15 +531,19 @@ Partial Public Class QuickMapPolyEdit
         Next
 
         'draw highlight shapes
+        Dim penHighlight As New Pen(Color.Green, 3)
         For Each ML As PolyMap.MapLine In m_Highlighted
-            G.DrawLines(New Pen(Color.Green, 3), ML.ToMapPoints.ToPixPointF(m_MapCoords))
+            G.DrawLines(penHighlight, ML.ToMapPoints.ToPixPointF(m_MapCoords))
         Next
+        penHighlight.Dispose()
 
         'draw blocks lines if any
+        Dim penBlock As New Pen(Color.Yellow, 3)
         For Each bl As BlockLabels In m_Blocks
             'draws centerline only (enough said)
-            G.DrawLines(New Pen(Color.Yellow, 3), bl.line.ToMapPoints.ToPixPointF(m_MapCoords))
+            G.DrawLines(penBlock, bl.line.ToMapPoints.ToPixPointF(m_MapCoords))
         Next
+        penBlock.Dispose()
 
         'draw blocks label if any
         If m_nAltitude <= 5000 Then
@@ -554,7 +561,9 @@ Partial Public Class QuickMapPolyEdit
         End If
         'draw any measure or distance lines
         If Not DistanceDraw.Parts.Part Is Nothing Then
-            G.DrawLines(New Pen(Color.Navy, 3), DistanceDraw.ToMapPoints.ToPixPointF(m_MapCoords))
+            Dim penMeasure As New Pen(Color.Navy, 3)
+            G.DrawLines(penMeasure, DistanceDraw.ToMapPoints.ToPixPointF(m_MapCoords))
+            penMeasure.Dispose()
         End If
 
         'draw quad polygon for a jumpto
@@ -607,6 +616,7 @@ Partial Public Class QuickMapPolyEdit
         Dim ft As SolidBrush = New SolidBrush(TextForeColor)
         G.FillRectangle(b, CType(x, Single), CType(y, Single), TextSize.Width, TextSize.Height)
         G.DrawString(gd.Name, TextFont, ft, CType(x, Single), CType(y, Single))
+        TextFont.Dispose() : TextFormat.Dispose() : b.Dispose() : ft.Dispose()
         'done with county name;
     End Sub
 
@@ -626,6 +636,7 @@ Partial Public Class QuickMapPolyEdit
         Dim TextLayoutRectangle As New SizeF(100, 200)           ' Define the size of the Text Layout Rectangle
         Dim TextFormat As New System.Drawing.StringFormat()      ' Define the text angle and alignments
         TextSize = G.MeasureString(gd.Name, m_Font_CourierBold)
+        TextFormat.Dispose()
         ' Centres on the visible part's centroid, so a grid cut by the map edge keeps its name on
         ' screen.
         Dim point As PolyMap.MapPoint = gdForeground.Centroid

@@ -220,6 +220,7 @@ Partial Public Class QuickMapPolyEdit
                 ptInLL = gd.Parts.Part(0).Points(0)
             Catch ex As Exception
                 ' Do not draw
+                fontBold.Dispose() : strfrmt.Dispose()
                 Return
             End Try
         End If
@@ -286,6 +287,7 @@ Partial Public Class QuickMapPolyEdit
                                     CSng(dTop))
             End If
         End If
+        fontBold.Dispose() : strfrmt.Dispose()
     End Sub
 #End Region
 End Class
