@@ -142,7 +142,7 @@ Public Class Abbr
                     z = InStr(abbr_table, prefix)
                     If z > 0 Then
                         m(x) = zz(x)
-                        v = InStrRev(",", Left$(abbr_table, z)) + 1
+                        v = InStrRev(Left$(abbr_table, z), ",") + 1
                         tmp(x) = Mid$(abbr_table, v, z - v)
                     Else
                         prefix = ""

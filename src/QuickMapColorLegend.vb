@@ -71,6 +71,7 @@ Public Class QuickMapColorLegend
         ' so the border sits on top of the hatch edge.
         e.Graphics.FillRectangle(HBrush, 4, 4, Pictb.Width - 8, Pictb.Height - 8)
         e.Graphics.DrawRectangle(Pen_Border, 4, 4, Pictb.Width - 8, Pictb.Height - 8)
+        Pen_Border.Dispose()
 
     End Sub
 
@@ -80,6 +81,7 @@ Public Class QuickMapColorLegend
         Dim HBrush As HatchBrush = m_Brushes_Poly(1)
         e.Graphics.FillRectangle(HBrush, 4, 4, Pictb.Width - 8, Pictb.Height - 8)
         e.Graphics.DrawRectangle(Pen_Border, 4, 4, Pictb.Width - 8, Pictb.Height - 8)
+        Pen_Border.Dispose()
 
     End Sub
 
@@ -89,6 +91,7 @@ Public Class QuickMapColorLegend
         Dim HBrush As HatchBrush = m_Brushes_Poly(2)
         e.Graphics.FillRectangle(HBrush, 4, 4, Pictb.Width - 8, Pictb.Height - 8)
         e.Graphics.DrawRectangle(Pen_Border, 4, 4, Pictb.Width - 8, Pictb.Height - 8)
+        Pen_Border.Dispose()
 
     End Sub
 
@@ -98,6 +101,7 @@ Public Class QuickMapColorLegend
         Dim HBrush As HatchBrush = m_Brushes_Poly(3)
         e.Graphics.FillRectangle(HBrush, 4, 4, Pictb.Width - 8, Pictb.Height - 8)
         e.Graphics.DrawRectangle(Pen_Border, 4, 4, Pictb.Width - 8, Pictb.Height - 8)
+        Pen_Border.Dispose()
 
     End Sub
 
@@ -107,6 +111,7 @@ Public Class QuickMapColorLegend
         Dim HBrush As HatchBrush = m_Brushes_Poly(4)
         e.Graphics.FillRectangle(HBrush, 4, 4, Pictb.Width - 8, Pictb.Height - 8)
         e.Graphics.DrawRectangle(Pen_Border, 4, 4, Pictb.Width - 8, Pictb.Height - 8)
+        Pen_Border.Dispose()
 
     End Sub
 
@@ -119,6 +124,7 @@ Public Class QuickMapColorLegend
         Dim HBrush As HatchBrush = m_Brushes_Poly(6)
         e.Graphics.FillRectangle(HBrush, 4, 4, Pictb.Width - 8, Pictb.Height - 8)
         e.Graphics.DrawRectangle(Pen_Border, 4, 4, Pictb.Width - 8, Pictb.Height - 8)
+        Pen_Border.Dispose()
 
     End Sub
 
@@ -128,6 +134,7 @@ Public Class QuickMapColorLegend
         Dim HBrush As HatchBrush = m_Brushes_Poly(7)
         e.Graphics.FillRectangle(HBrush, 4, 4, Pictb.Width - 8, Pictb.Height - 8)
         e.Graphics.DrawRectangle(Pen_Border, 4, 4, Pictb.Width - 8, Pictb.Height - 8)
+        Pen_Border.Dispose()
 
     End Sub
 
@@ -137,6 +144,7 @@ Public Class QuickMapColorLegend
         Dim HBrush As HatchBrush = m_Brushes_Poly(8)
         e.Graphics.FillRectangle(HBrush, 4, 4, Pictb.Width - 8, Pictb.Height - 8)
         e.Graphics.DrawRectangle(Pen_Border, 4, 4, Pictb.Width - 8, Pictb.Height - 8)
+        Pen_Border.Dispose()
 
     End Sub
 
@@ -146,6 +154,7 @@ Public Class QuickMapColorLegend
         Dim HBrush As HatchBrush = m_Brushes_Poly(9)
         e.Graphics.FillRectangle(HBrush, 4, 4, Pictb.Width - 8, Pictb.Height - 8)
         e.Graphics.DrawRectangle(Pen_Border, 4, 4, Pictb.Width - 8, Pictb.Height - 8)
+        Pen_Border.Dispose()
 
     End Sub
 
@@ -160,6 +169,7 @@ Public Class QuickMapColorLegend
         Dim HBrush As HatchBrush = m_Brushes_Grids(0)
         e.Graphics.FillRectangle(HBrush, 4, 4, Pictb.Width - 8, Pictb.Height - 8)
         e.Graphics.DrawRectangle(Pen_Border, 4, 4, Pictb.Width - 8, Pictb.Height - 8)
+        Pen_Border.Dispose()
 
     End Sub
 
@@ -169,6 +179,7 @@ Public Class QuickMapColorLegend
         Dim HBrush As HatchBrush = m_Brushes_Grids(1)
         e.Graphics.FillRectangle(HBrush, 4, 4, Pictb.Width - 8, Pictb.Height - 8)
         e.Graphics.DrawRectangle(Pen_Border, 4, 4, Pictb.Width - 8, Pictb.Height - 8)
+        Pen_Border.Dispose()
 
     End Sub
 
@@ -178,6 +189,7 @@ Public Class QuickMapColorLegend
         Dim HBrush As HatchBrush = m_Brushes_Grids(2)
         e.Graphics.FillRectangle(HBrush, 4, 4, Pictb.Width - 8, Pictb.Height - 8)
         e.Graphics.DrawRectangle(Pen_Border, 4, 4, Pictb.Width - 8, Pictb.Height - 8)
+        Pen_Border.Dispose()
 
     End Sub
 
@@ -187,6 +199,7 @@ Public Class QuickMapColorLegend
         Dim HBrush As HatchBrush = m_Brushes_Grids(3)
         e.Graphics.FillRectangle(HBrush, 4, 4, Pictb.Width - 8, Pictb.Height - 8)
         e.Graphics.DrawRectangle(Pen_Border, 4, 4, Pictb.Width - 8, Pictb.Height - 8)
+        Pen_Border.Dispose()
 
     End Sub
 
@@ -196,6 +209,7 @@ Public Class QuickMapColorLegend
         Dim HBrush As HatchBrush = m_Brushes_Grids(4)
         e.Graphics.FillRectangle(HBrush, 4, 4, Pictb.Width - 8, Pictb.Height - 8)
         e.Graphics.DrawRectangle(Pen_Border, 4, 4, Pictb.Width - 8, Pictb.Height - 8)
+        Pen_Border.Dispose()
 
     End Sub
 

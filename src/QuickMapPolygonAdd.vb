@@ -114,7 +114,7 @@ Public Class QuickMapPolygonAdd
         Else
             DateTime_NEW_Expire.Enabled = True
             m_bGS_New_ExpireDateIsNever = False
-            m_GS_New_EffectiveDate = DateTime_NEW_Expire.Value
+            m_GS_New_ExpireDate = DateTime_NEW_Expire.Value
         End If
 
     End Sub

@@ -71,6 +71,10 @@ Public Class QuickMapPostGrids
     ''' A new total resets every counter and the bar's range.
     ''' </summary>
     Public Sub HANDLER_OnGridsToPost(ByVal nCount As Integer) Handles m_QuickMapPostGridsThread.GridsToPost
+        If Me.InvokeRequired Then
+            Me.Invoke(New QuickMapPostGridsThread.GridsToPostEventHandler(AddressOf HANDLER_OnGridsToPost), nCount)
+            Return
+        End If
         m_nGridsToPost = nCount
         m_nGridsProcessed = 0
         m_nGridsPosted_OK = 0
@@ -82,6 +86,10 @@ Public Class QuickMapPostGrids
     End Sub
 
     Public Sub HANDLER_OnPosted(ByVal szPolyName As String) Handles m_QuickMapPostGridsThread.Posted
+        If Me.InvokeRequired Then
+            Me.Invoke(New QuickMapPostGridsThread.PostedEventHandler(AddressOf HANDLER_OnPosted), szPolyName)
+            Return
+        End If
         m_nGridsPosted_OK = m_nGridsPosted_OK + 1
         m_nGridsProcessed = m_nGridsProcessed + 1
         ' Setting Value above Maximum throws, so extra results past the announced total leave the
@@ -93,6 +101,10 @@ Public Class QuickMapPostGrids
     End Sub
 
     Public Sub HANDLER_OnPostingError(ByVal szPolyName As String, ByVal szReason As String) Handles m_QuickMapPostGridsThread.PostingError
+        If Me.InvokeRequired Then
+            Me.Invoke(New QuickMapPostGridsThread.PostingErrorEventHandler(AddressOf HANDLER_OnPostingError), szPolyName, szReason)
+            Return
+        End If
         m_nGridsPosted_ERR = m_nGridsPosted_ERR + 1
         m_nGridsProcessed = m_nGridsProcessed + 1
         If (m_nGridsProcessed <= Me.ProgressBar.Maximum) Then
@@ -104,10 +116,18 @@ Public Class QuickMapPostGrids
     End Sub
 
     Public Sub HANDLER_OnStatusUpdate(ByVal szStatus As String) Handles m_QuickMapPostGridsThread.StatusUpdate
+        If Me.InvokeRequired Then
+            Me.Invoke(New QuickMapPostGridsThread.StatusUpdateEventHandler(AddressOf HANDLER_OnStatusUpdate), szStatus)
+            Return
+        End If
         Me.labelStatus.Text = szStatus
     End Sub
 
     Public Sub HANDLER_OnStarted() Handles m_QuickMapPostGridsThread.Started
+        If Me.InvokeRequired Then
+            Me.Invoke(New QuickMapPostGridsThread.StartedEventHandler(AddressOf HANDLER_OnStarted))
+            Return
+        End If
         m_bRunning = True
         btnCancel.Enabled = True
         ' Elapsed time counts from Started, not from form creation, so connecting time is left out
@@ -116,6 +136,10 @@ Public Class QuickMapPostGrids
     End Sub
 
     Public Sub HANDLER_OnStopped(ByVal bSuccess As Boolean) Handles m_QuickMapPostGridsThread.Stopped
+        If Me.InvokeRequired Then
+            Me.Invoke(New QuickMapPostGridsThread.StoppedEventHandler(AddressOf HANDLER_OnStopped), bSuccess)
+            Return
+        End If
         btnCancel.Enabled = False
         btnOK.Enabled = True
         m_bRunning = False

@@ -67,6 +67,10 @@ Public Class QuickMapPostPoly
     End Sub
 
     Public Sub HANDLER_OnPolygonsToPost(ByVal nCount As Integer) Handles m_QuickMapPostPolyThread.PolygonsToPost
+        If Me.InvokeRequired Then
+            Me.Invoke(New QuickMapPostPolyThread.PolygonsToPostEventHandler(AddressOf HANDLER_OnPolygonsToPost), nCount)
+            Return
+        End If
         m_nPolygonsToPost = nCount
         m_nPolygonsProcessed = 0
         m_nPolygonsPosted_OK = 0
@@ -78,6 +82,10 @@ Public Class QuickMapPostPoly
     End Sub
 
     Public Sub HANDLER_OnPosted(ByVal szPolyName As String) Handles m_QuickMapPostPolyThread.Posted
+        If Me.InvokeRequired Then
+            Me.Invoke(New QuickMapPostPolyThread.PostedEventHandler(AddressOf HANDLER_OnPosted), szPolyName)
+            Return
+        End If
         m_nPolygonsPosted_OK += 1
         m_nPolygonsProcessed += 1
         ' Setting Value above Maximum throws, so any results past the announced count leave the
@@ -89,6 +97,10 @@ Public Class QuickMapPostPoly
     End Sub
 
     Public Sub HANDLER_OnPostingError(ByVal szPolyName As String, ByVal szReason As String) Handles m_QuickMapPostPolyThread.PostingError
+        If Me.InvokeRequired Then
+            Me.Invoke(New QuickMapPostPolyThread.PostingErrorEventHandler(AddressOf HANDLER_OnPostingError), szPolyName, szReason)
+            Return
+        End If
         m_nPolygonsPosted_ERR += 1
         m_nPolygonsProcessed += 1
         If m_nPolygonsProcessed <= ProgressBar.Maximum Then
@@ -100,10 +112,18 @@ Public Class QuickMapPostPoly
     End Sub
 
     Public Sub HANDLER_OnStatusUpdate(ByVal szStatus As String) Handles m_QuickMapPostPolyThread.StatusUpdate
+        If Me.InvokeRequired Then
+            Me.Invoke(New QuickMapPostPolyThread.StatusUpdateEventHandler(AddressOf HANDLER_OnStatusUpdate), szStatus)
+            Return
+        End If
         labelStatus.Text = szStatus
     End Sub
 
     Public Sub HANDLER_OnStarted() Handles m_QuickMapPostPolyThread.Started
+        If Me.InvokeRequired Then
+            Me.Invoke(New QuickMapPostPolyThread.StartedEventHandler(AddressOf HANDLER_OnStarted))
+            Return
+        End If
         m_bRunning = True
         btnCancel.Enabled = True
         ' Elapsed time is measured from this event, not from when the form was built.
@@ -111,6 +131,10 @@ Public Class QuickMapPostPoly
     End Sub
 
     Public Sub HANDLER_OnStopped(ByVal bSuccess As Boolean) Handles m_QuickMapPostPolyThread.Stopped
+        If Me.InvokeRequired Then
+            Me.Invoke(New QuickMapPostPolyThread.StoppedEventHandler(AddressOf HANDLER_OnStopped), bSuccess)
+            Return
+        End If
         btnCancel.Enabled = False
         btnOK.Enabled = True
         m_bRunning = False

@@ -115,8 +115,9 @@ Public Class QuickMapPostPolyThread
             PostItem(itemEx.m_szFIPS.Substring(0, 2), itemEx.m_szFIPS.Substring(2, 3), itemEx.m_objPS, nPolygonsPosted)
         Next
 
-        ' Individual failures are reported through PostingError and do not change this result.
-        Return True
+        ' Individual failures are reported through PostingError and do not change this result; an
+        ' abort does.
+        Return Not m_bAbort
     End Function
 
     ''' <summary>

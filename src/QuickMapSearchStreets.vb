@@ -32,10 +32,18 @@ Partial Public Class QuickMapSearchStreets
     End Sub
 
     Private Sub OnSearch_StatusUpdate(ByVal szStatus As String) Handles m_QuickMapSearchThread.StatusUpdate
+        If Me.InvokeRequired Then
+            Me.Invoke(New QuickMapSearchThread.StatusUpdateEventHandler(AddressOf OnSearch_StatusUpdate), szStatus)
+            Return
+        End If
         labelStatus.Text = szStatus
     End Sub
 
     Private Sub OnSearch_Stopped(ByVal bSuccess As Boolean) Handles m_QuickMapSearchThread.Stopped
+        If Me.InvokeRequired Then
+            Me.Invoke(New QuickMapSearchThread.StoppedEventHandler(AddressOf OnSearch_Stopped), bSuccess)
+            Return
+        End If
          ' The form has no control box, so it closes itself once the search stops.
          m_Param.m_bSuccess = bSuccess
 		Me.Close()

@@ -177,6 +177,14 @@ Public Class ServerJobsTests
         ps.m_bNewSelection = True
         ps.m_bModified = True
         p.m_MemberPoly.Add(ps.m_nPolygonID, ps)
+        ' Abort pressed as the posting starts: nothing is posted, and the run is no success.
+        Dim aborted As New QuickMapPostPolyThread
+        Dim d0 As New Done
+        AddHandler aborted.Started, Sub() aborted.m_bAbort = True
+        AddHandler aborted.Stopped, AddressOf d0.Stopped
+        aborted.Start(p)
+        Assert.False(d0.Wait())
+        Assert.Equal(-1L, ps.m_nPolygonID)
         Dim t As New QuickMapPostPolyThread
         Dim d As New Done
         AddHandler t.Stopped, AddressOf d.Stopped
