@@ -340,7 +340,7 @@ Public Class Lanletra
     Private Function View(ByVal szState As String, ByVal szCounty As String, ByVal dLat As Double, ByVal dLon As Double, ByVal szAltitude As String, ByVal map As PictureBox, ByVal coords As MapCoordinates) As Image
         Dim nWidth As Integer = Math.Max(map.Width, 1)
         Dim nHeight As Integer = Math.Max(map.Height, 1)
-        Dim dHeight As Double = Val(szAltitude) / 0.65 / 1609.344 / 69.05
+        Dim dHeight As Double = Val(szAltitude) / 0.65 / 1609.344 / Geo.MILES_PER_DEGREE
         If dHeight <= 0 OrElse (dLat = 0 AndAlso dLon = 0) Then
             Dim dt As DataTable = Query("SELECT [shape] FROM [Layer_Shapes] WHERE [layer] = 'County' AND [state] = @0 AND [county] = @1", szState, szCounty)
             If dt.Rows.Count = 0 Then Throw New ArgumentException("No map of " & szCounty & ", " & szState)
