@@ -108,24 +108,24 @@ Public Class FormGetData
         ' The thread starts on Load, so m_PARAM must be set before the form is shown.
         m_GetDataThread.Start(Me.m_PARAM)
     End Sub
-    Private Sub FormInitThread_OnStarted() Handles m_GetDataThread.Started
+    Private Sub FormGetDataThread_OnStarted() Handles m_GetDataThread.Started
 
     End Sub
 
-    Private Sub FormInitThread_OnStopped(ByVal bSuccess As Boolean) Handles m_GetDataThread.Stopped
+    Private Sub FormGetDataThread_OnStopped(ByVal bSuccess As Boolean) Handles m_GetDataThread.Stopped
         ' Events arrive on the worker thread, so they are marshalled to the UI thread before
         ' touching controls.
         If Me.InvokeRequired Then
-            Me.Invoke(New FormGetDataThread.StoppedEventHandler(AddressOf FormInitThread_OnStopped), bSuccess)
+            Me.Invoke(New FormGetDataThread.StoppedEventHandler(AddressOf FormGetDataThread_OnStopped), bSuccess)
             Return
         End If
         Me.m_bSuccess = bSuccess
         Me.Close()
     End Sub
 
-    Private Sub FormInitThread_OnStatusUpdate(ByVal szStatus As String) Handles m_GetDataThread.StatusUpdate
+    Private Sub FormGetDataThread_OnStatusUpdate(ByVal szStatus As String) Handles m_GetDataThread.StatusUpdate
         If Me.InvokeRequired Then
-            Me.Invoke(New FormGetDataThread.StatusUpdateEventHandler(AddressOf FormInitThread_OnStatusUpdate), szStatus)
+            Me.Invoke(New FormGetDataThread.StatusUpdateEventHandler(AddressOf FormGetDataThread_OnStatusUpdate), szStatus)
             Return
         End If
         Me.labelStatus.Text = szStatus
