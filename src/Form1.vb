@@ -848,9 +848,9 @@ GRIDS_AGAIN2:
         szMessage = String.Format("Grid Count statistics were not fetched due to{0}the number of member codes in the list. This{0}operation may take about a minute to complete.{0}{0}Fetch grid statistics now?", vbCrLf)
         If MsgBox(szMessage, MsgBoxStyle.YesNo Or MsgBoxStyle.Question) = MsgBoxResult.No Then Return
         '** GET THE GRID STATISTICS
-        Dim m_PARAM As FormGetDataThreadParam
-        m_PARAM = New FormGetDataThreadParam
-        m_PARAM.m_AppData = m_AppData
+        Dim PARAM As FormGetDataThreadParam
+        PARAM = New FormGetDataThreadParam
+        PARAM.m_AppData = m_AppData
 
         Dim arr_AllMembers As ArrayList
         arr_AllMembers = Nothing
@@ -945,12 +945,12 @@ GRIDS_AGAIN2:
                 szSQL = sbSQL.ToString
                 ' A batch is queued only if at least one ID was written into its IN list.
                 If bGotOne = False Then
-                    m_PARAM.m_SQLDS_COMMANDS.Add(szSQL)
+                    PARAM.m_SQLDS_COMMANDS.Add(szSQL)
                 End If
             Next
 
             FORM = New FormGetData
-            FORM.m_PARAM = m_PARAM
+            FORM.m_PARAM = PARAM
             FORM.m_szOperationText = "Getting Grid Statistics"
             FORM.ShowDialog(Me)
             FORM.Dispose()
@@ -959,7 +959,7 @@ GRIDS_AGAIN2:
                 MsgBox("Failed to get grid statistics.", MsgBoxStyle.OKOnly Or MsgBoxStyle.Information)
                 Return
             Else
-                For Each DS In m_PARAM.m_SQLDS_COMMANDS_RESULTS
+                For Each DS In PARAM.m_SQLDS_COMMANDS_RESULTS
                     m_AppData.LOAD_GridCounts(DS)
                     DS.Dispose()
                 Next

@@ -54,7 +54,7 @@ Public Class FormGetDataThread
     Public Function PerformFunction() As Boolean
         Dim iCount As Int32 = m_PARAM.m_SQLDS_COMMANDS.Count
         Dim i As Int32 = 0
-        Dim m_bSuccess As Boolean = True
+        Dim bSuccess As Boolean = True
         Dim ds As DataSet = Nothing
         ' Each command adds exactly one entry to the results, so result N matches command N. A
         ' null command gives Nothing without counting as a failure.
@@ -76,13 +76,13 @@ Public Class FormGetDataThread
                 ' the last error message is kept.
                 If (ds Is Nothing OrElse ds.Tables.Count = 0) Then
                     m_PARAM.m_AppData.m_szLastError = String.Format("Error Getting Data: {0}", szError)
-                    m_bSuccess = False
+                    bSuccess = False
                     ds = Nothing
                 End If
             End If
             m_PARAM.m_SQLDS_COMMANDS_RESULTS.Add(ds)
         Next
-        Return m_bSuccess
+        Return bSuccess
     End Function
 End Class
 Public Class FormGetData
