@@ -271,8 +271,8 @@ Public Class Form1
                 COL.Width = -2
             Next
         Else
-            Dim nST As String
-            Dim nCO As String
+            Dim szST As String
+            Dim szCO As String
 
             Dim nGridCount As Integer
             Dim nShapeCount As Integer
@@ -284,10 +284,10 @@ Public Class Form1
             If m_AppData.m_szCenterName = "MELTAVEL" Then szGridCountDefault = "<Unavailable>"
             For Each LVI In ListViewCounty.Items
                 DR = LVI.Tag
-                nST = DR("st")
-                nCO = DR("co")
-                nGridCount = m_AppData.GetGridCountForMemberCounty(nMemberID, nST, nCO)
-                nShapeCount = m_AppData.GetShapeCountForMemberCounty(nMemberID, nST, nCO)
+                szST = DR("st")
+                szCO = DR("co")
+                nGridCount = m_AppData.GetGridCountForMemberCounty(nMemberID, szST, szCO)
+                nShapeCount = m_AppData.GetShapeCountForMemberCounty(nMemberID, szST, szCO)
                 ' A negative grid count shows the default text instead of a number.
                 If nGridCount >= 0 Then LVI.SubItems(2).Text = nGridCount.ToString Else LVI.SubItems(2).Text = szGridCountDefault
                 LVI.SubItems(3).Text = nShapeCount.ToString
@@ -737,7 +737,7 @@ GRIDS_AGAIN:
         my_county = New MemberPolyMaint.PolyMap.MapPoly(parts(1))
         my_county.Pen = New System.Drawing.Pen(System.Drawing.Color.Blue, 2)
         Dim rCOUNTY As MemberPolyMaint.PolyMap.MapRect = my_county.Extent
-        Dim shpCounty As MemberPolyMaint.PolyMap.MapPoly
+        Dim shpGrid As MemberPolyMaint.PolyMap.MapPoly
         Dim szShape As String
 
 GRIDS_AGAIN2:
@@ -763,9 +763,9 @@ GRIDS_AGAIN2:
         ' Part 0 holds the status, so the grid shapes start at part 1.
         For i = 1 To parts.Length - 1
             szShape = parts(i)
-            shpCounty = New MemberPolyMaint.PolyMap.MapPoly(szShape)
-            shpCounty.Pen = New System.Drawing.Pen(System.Drawing.Color.Red, 3)
-            colGrids.Add(shpCounty)
+            shpGrid = New MemberPolyMaint.PolyMap.MapPoly(szShape)
+            shpGrid.Pen = New System.Drawing.Pen(System.Drawing.Color.Red, 3)
+            colGrids.Add(shpGrid)
         Next
 
         Dim szGRIDS_File As String
@@ -775,15 +775,15 @@ GRIDS_AGAIN2:
         szGRIDS_File = String.Format("GRIDS_{0}.TXT", szState)
         Try
             swGRIDS = New IO.StreamWriter(szGRIDS_File, True)
-            For Each shpCounty In colGrids
-                szData = String.Format("'{0}','{1}','{2}'", szST, szCO, shpCounty.Name)
+            For Each shpGrid In colGrids
+                szData = String.Format("'{0}','{1}','{2}'", szST, szCO, shpGrid.Name)
                 swGRIDS.WriteLine(szData)
             Next
             swGRIDS.Flush()
             swGRIDS.Close()
 
-        Catch qq As Exception
-            MsgBox(qq.Message)
+        Catch ex As Exception
+            MsgBox(ex.Message)
             If IsNothing(swGRIDS) = False Then
                 Try
                     swGRIDS.Close()
