@@ -73,15 +73,15 @@ Public Class FormLoadDataThread
         Dim qrQuery As DataSet = Nothing
         Dim grQuery As DataSet = Nothing
         Dim nGridlets As Integer = 255
-        Dim nGridMeshQueryValue As Integer
+        Dim nMemberCodeCount As Integer
         Dim szSQL As String
 
         RaiseEvent StatusUpdate("Validating Member Code")
         ' Single quotes are doubled so the code can sit inside the SQL string literal.
-        nGridMeshQueryValue = m_Param.m_AppData.m_Lanletra.SQL_SELECT_COUNT( _
+        nMemberCodeCount = m_Param.m_AppData.m_Lanletra.SQL_SELECT_COUNT( _
         String.Format("SELECT COUNT(*) FROM [Members] WHERE [code]='{0}'", Replace(m_Param.m_szMemberCode, "'", "''")))
         ' Zero rows and more than one row both stop the load.
-        If (nGridMeshQueryValue <> 1) Then
+        If (nMemberCodeCount <> 1) Then
             ' This message box is shown from the worker thread.
             m_szLastError = String.Format("Error: Member Code '{0}' No Longer Exists", m_Param.m_szMemberCode)
             MsgBox(m_szLastError, MsgBoxStyle.ApplicationModal Or MsgBoxStyle.OkOnly Or MsgBoxStyle.Exclamation, "Member Polygon Maintenance")
