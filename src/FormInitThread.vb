@@ -116,7 +116,7 @@ Public Class FormInitThread
         RaiseEvent StatusUpdate("Getting Account Information")
 
         ' Get Our User Account:
-        szSQL = String.Format("SELECT * FROM [Users] WHERE [account]='{0}'", CStr(m_InitParam.m_AppData.ServerUsername).Replace("'", "''"))
+        szSQL = String.Format("SELECT * FROM [Users] WHERE [account]='{0}'", m_InitParam.m_AppData.ServerUsername.Replace("'", "''"))
         If Not HELPER_GetDataSet(szSQL, DS, 4) Then
             m_InitParam.m_AppData.m_szLastError = "Error Loading User Data"
             Return False
@@ -152,7 +152,7 @@ Public Class FormInitThread
 
         ' SQL TO GET THE MEMBER CODES:
         '#6903 - Display ALL members for editing
-        szSQL = String.Format("SELECT DISTINCT [Members].[member_id], [Members].[code], [Members].[name], [User_Members].[read_only] FROM [User_Members], [Members] WHERE ([User_Members].[account]='{0}' AND [User_Members].[member_id] = [Members].[member_id]) OR ([User_Members].[account]='{0}' AND [User_Members].[member_id] = -1) ORDER BY [Members].[code]", CStr(m_InitParam.m_AppData.m_Lanletra.account).Replace("'", "''"))
+        szSQL = String.Format("SELECT DISTINCT [Members].[member_id], [Members].[code], [Members].[name], [User_Members].[read_only] FROM [User_Members], [Members] WHERE ([User_Members].[account]='{0}' AND [User_Members].[member_id] = [Members].[member_id]) OR ([User_Members].[account]='{0}' AND [User_Members].[member_id] = -1) ORDER BY [Members].[code]", m_InitParam.m_AppData.m_Lanletra.account.Replace("'", "''"))
 
         If Not HELPER_GetDataSet(szSQL, DS, 4) Then
             m_InitParam.m_AppData.m_szLastError = "Error Loading Member Codes"

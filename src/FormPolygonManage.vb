@@ -76,7 +76,7 @@ Public Class FormPolygonManage
         For Each sz As String In arrStrings
             ' Splitting on the comma works because neither the labels nor yyyy-MM-dd dates contain
             ' one.
-            Dim aFields = sz.Split(CChar(",".ToString))
+            Dim aFields = sz.Split(","c)
             Dim LVI As ListViewItem = ListView_Effective.Items.Add(aFields(0))
             LVI.SubItems.Add(aFields(1))
             LVI.SubItems.Add("<No Change>")
