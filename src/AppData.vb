@@ -171,13 +171,12 @@ Public Class AppData
     End Property
     Public Function GetPreviousDayOfWeek(ByVal theDay As System.DayOfWeek) As DateTime
         Dim dtTest As DateTime = DateTime.Now
-        Dim ts, tsOneDay As System.TimeSpan
+        Dim tsOneDay As System.TimeSpan
         tsOneDay = New TimeSpan(1, 0, 0, 0)
-        ts = tsOneDay
         ' Today counts if it is already theDay. The time of day is kept, and this steps back at
         ' most six days.
         While dtTest.DayOfWeek <> theDay
-            dtTest = dtTest.Subtract(ts)
+            dtTest = dtTest.Subtract(tsOneDay)
         End While
         Return dtTest
     End Function

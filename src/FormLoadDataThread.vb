@@ -65,9 +65,7 @@ Public Class FormLoadDataThread
     Public Function PerformLoadData() As Boolean
         Dim nCount As Integer
 
-        Dim ts As New TimeSpan(1, 0, 0)
-
-        Dim timespanCheck As TimeSpan = ts
+        Dim timespanCheck As New TimeSpan(1, 0, 0)
         Dim PreviousPolySelected As PolygonSelection = Nothing
         Dim CurrPoly As PolygonSelection = Nothing
         Dim qrQuery As DataSet = Nothing

@@ -123,8 +123,6 @@ Public Class SelectionAttributeModification
             iYear = iYear + 1
         End If
 
-        Dim dtResult As DateTime = New DateTime(iYear, iMonth, 1, 0, 0, 0)
-
-        Return dtResult
+        Return New DateTime(iYear, iMonth, 1, 0, 0, 0)
     End Function
 End Class
