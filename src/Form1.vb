@@ -271,8 +271,8 @@ Public Class Form1
                 COL.Width = -2
             Next
         Else
-            Dim nST As String
-            Dim nCO As String
+            Dim szST As String
+            Dim szCO As String
 
             Dim nGridCount As Integer
             Dim nShapeCount As Integer
@@ -284,10 +284,10 @@ Public Class Form1
             If m_AppData.m_szCenterName = "MELTAVEL" Then szGridCountDefault = "<Unavailable>"
             For Each LVI In ListViewCounty.Items
                 DR = LVI.Tag
-                nST = DR("st")
-                nCO = DR("co")
-                nGridCount = m_AppData.GetGridCountForMemberCounty(nMemberID, nST, nCO)
-                nShapeCount = m_AppData.GetShapeCountForMemberCounty(nMemberID, nST, nCO)
+                szST = DR("st")
+                szCO = DR("co")
+                nGridCount = m_AppData.GetGridCountForMemberCounty(nMemberID, szST, szCO)
+                nShapeCount = m_AppData.GetShapeCountForMemberCounty(nMemberID, szST, szCO)
                 ' A negative grid count shows the default text instead of a number.
                 If nGridCount >= 0 Then LVI.SubItems(2).Text = nGridCount.ToString Else LVI.SubItems(2).Text = szGridCountDefault
                 LVI.SubItems(3).Text = nShapeCount.ToString
@@ -737,7 +737,7 @@ GRIDS_AGAIN:
         my_county = New MemberPolyMaint.PolyMap.MapPoly(parts(1))
         my_county.Pen = New System.Drawing.Pen(System.Drawing.Color.Blue, 2)
         Dim rCOUNTY As MemberPolyMaint.PolyMap.MapRect = my_county.Extent
-        Dim shpCounty As MemberPolyMaint.PolyMap.MapPoly
+        Dim shpGrid As MemberPolyMaint.PolyMap.MapPoly
         Dim szShape As String
 
 GRIDS_AGAIN2:
@@ -763,9 +763,9 @@ GRIDS_AGAIN2:
         ' Part 0 holds the status, so the grid shapes start at part 1.
         For i = 1 To parts.Length - 1
             szShape = parts(i)
-            shpCounty = New MemberPolyMaint.PolyMap.MapPoly(szShape)
-            shpCounty.Pen = New System.Drawing.Pen(System.Drawing.Color.Red, 3)
-            colGrids.Add(shpCounty)
+            shpGrid = New MemberPolyMaint.PolyMap.MapPoly(szShape)
+            shpGrid.Pen = New System.Drawing.Pen(System.Drawing.Color.Red, 3)
+            colGrids.Add(shpGrid)
         Next
 
         Dim szGRIDS_File As String
@@ -775,15 +775,15 @@ GRIDS_AGAIN2:
         szGRIDS_File = String.Format("GRIDS_{0}.TXT", szState)
         Try
             swGRIDS = New IO.StreamWriter(szGRIDS_File, True)
-            For Each shpCounty In colGrids
-                szData = String.Format("'{0}','{1}','{2}'", szST, szCO, shpCounty.Name)
+            For Each shpGrid In colGrids
+                szData = String.Format("'{0}','{1}','{2}'", szST, szCO, shpGrid.Name)
                 swGRIDS.WriteLine(szData)
             Next
             swGRIDS.Flush()
             swGRIDS.Close()
 
-        Catch qq As Exception
-            MsgBox(qq.Message)
+        Catch ex As Exception
+            MsgBox(ex.Message)
             If IsNothing(swGRIDS) = False Then
                 Try
                     swGRIDS.Close()
@@ -848,9 +848,9 @@ GRIDS_AGAIN2:
         szMessage = String.Format("Grid Count statistics were not fetched due to{0}the number of member codes in the list. This{0}operation may take about a minute to complete.{0}{0}Fetch grid statistics now?", vbCrLf)
         If MsgBox(szMessage, MsgBoxStyle.YesNo Or MsgBoxStyle.Question) = MsgBoxResult.No Then Return
         '** GET THE GRID STATISTICS
-        Dim m_PARAM As FormGetDataThreadParam
-        m_PARAM = New FormGetDataThreadParam
-        m_PARAM.m_AppData = m_AppData
+        Dim PARAM As FormGetDataThreadParam
+        PARAM = New FormGetDataThreadParam
+        PARAM.m_AppData = m_AppData
 
         Dim arr_AllMembers As ArrayList
         arr_AllMembers = Nothing
@@ -945,12 +945,12 @@ GRIDS_AGAIN2:
                 szSQL = sbSQL.ToString
                 ' A batch is queued only if at least one ID was written into its IN list.
                 If bGotOne = False Then
-                    m_PARAM.m_SQLDS_COMMANDS.Add(szSQL)
+                    PARAM.m_SQLDS_COMMANDS.Add(szSQL)
                 End If
             Next
 
             FORM = New FormGetData
-            FORM.m_PARAM = m_PARAM
+            FORM.m_PARAM = PARAM
             FORM.m_szOperationText = "Getting Grid Statistics"
             FORM.ShowDialog(Me)
             FORM.Dispose()
@@ -959,7 +959,7 @@ GRIDS_AGAIN2:
                 MsgBox("Failed to get grid statistics.", MsgBoxStyle.OKOnly Or MsgBoxStyle.Information)
                 Return
             Else
-                For Each DS In m_PARAM.m_SQLDS_COMMANDS_RESULTS
+                For Each DS In PARAM.m_SQLDS_COMMANDS_RESULTS
                     m_AppData.LOAD_GridCounts(DS)
                     DS.Dispose()
                 Next

@@ -54,7 +54,7 @@ Public Class FormGetDataThread
     Public Function PerformFunction() As Boolean
         Dim iCount As Int32 = m_PARAM.m_SQLDS_COMMANDS.Count
         Dim i As Int32 = 0
-        Dim m_bSuccess As Boolean = True
+        Dim bSuccess As Boolean = True
         Dim ds As DataSet = Nothing
         ' Each command adds exactly one entry to the results, so result N matches command N. A
         ' null command gives Nothing without counting as a failure.
@@ -76,13 +76,13 @@ Public Class FormGetDataThread
                 ' the last error message is kept.
                 If (ds Is Nothing OrElse ds.Tables.Count = 0) Then
                     m_PARAM.m_AppData.m_szLastError = String.Format("Error Getting Data: {0}", szError)
-                    m_bSuccess = False
+                    bSuccess = False
                     ds = Nothing
                 End If
             End If
             m_PARAM.m_SQLDS_COMMANDS_RESULTS.Add(ds)
         Next
-        Return m_bSuccess
+        Return bSuccess
     End Function
 End Class
 Public Class FormGetData
@@ -108,24 +108,24 @@ Public Class FormGetData
         ' The thread starts on Load, so m_PARAM must be set before the form is shown.
         m_GetDataThread.Start(Me.m_PARAM)
     End Sub
-    Private Sub FormInitThread_OnStarted() Handles m_GetDataThread.Started
+    Private Sub FormGetDataThread_OnStarted() Handles m_GetDataThread.Started
 
     End Sub
 
-    Private Sub FormInitThread_OnStopped(ByVal bSuccess As Boolean) Handles m_GetDataThread.Stopped
+    Private Sub FormGetDataThread_OnStopped(ByVal bSuccess As Boolean) Handles m_GetDataThread.Stopped
         ' Events arrive on the worker thread, so they are marshalled to the UI thread before
         ' touching controls.
         If Me.InvokeRequired Then
-            Me.Invoke(New FormGetDataThread.StoppedEventHandler(AddressOf FormInitThread_OnStopped), bSuccess)
+            Me.Invoke(New FormGetDataThread.StoppedEventHandler(AddressOf FormGetDataThread_OnStopped), bSuccess)
             Return
         End If
         Me.m_bSuccess = bSuccess
         Me.Close()
     End Sub
 
-    Private Sub FormInitThread_OnStatusUpdate(ByVal szStatus As String) Handles m_GetDataThread.StatusUpdate
+    Private Sub FormGetDataThread_OnStatusUpdate(ByVal szStatus As String) Handles m_GetDataThread.StatusUpdate
         If Me.InvokeRequired Then
-            Me.Invoke(New FormGetDataThread.StatusUpdateEventHandler(AddressOf FormInitThread_OnStatusUpdate), szStatus)
+            Me.Invoke(New FormGetDataThread.StatusUpdateEventHandler(AddressOf FormGetDataThread_OnStatusUpdate), szStatus)
             Return
         End If
         Me.labelStatus.Text = szStatus
