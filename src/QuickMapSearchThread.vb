@@ -70,13 +70,13 @@ Public Class QuickMapSearchThread
 					End If
 				Next
 			Else
-				Dim szCheese As String = m_Param.m_szStreet
+				Dim szPattern As String = m_Param.m_szStreet
 				' Without an explicit '*', the term is wrapped as "*term*" so it matches anywhere
 				' in the name.
-				If szCheese.IndexOf("*") = -1 Then
-					szCheese = "*" & m_Param.m_szStreet.Trim & "*"
+				If szPattern.IndexOf("*") = -1 Then
+					szPattern = "*" & m_Param.m_szStreet.Trim & "*"
 				End If
-				szOutput = m_Param.m_AppData.m_Newtin.GetCommand("QMBulk;instrattribs;" & m_Param.m_szState & ";" & m_Param.m_szCounty & ";roads;fullname;fullname;" & abbr.Proper(szCheese).Replace("'", "''") & ";False;True", True)
+				szOutput = m_Param.m_AppData.m_Newtin.GetCommand("QMBulk;instrattribs;" & m_Param.m_szState & ";" & m_Param.m_szCounty & ";roads;fullname;fullname;" & abbr.Proper(szPattern).Replace("'", "''") & ";False;True", True)
 			End If
 
 			aryResults = szOutput.Split(";".ToCharArray)
