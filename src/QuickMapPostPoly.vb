@@ -23,7 +23,7 @@ Public Class QuickMapPostPoly
     End Sub
 
     Private Sub Timer1_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer1.Tick
-        Dim d2 As Double
+        Dim dSecsToGo As Double
         ' The worker is created once, on the first tick after Load, and its events drive all later
         ' updates.
         If Not m_bThreadCreated Then
@@ -43,23 +43,23 @@ Public Class QuickMapPostPoly
                 Else
                     ' Remaining time is elapsed × total ÷ processed, minus elapsed. For example,
                     ' 20 s elapsed with 10 of 50 done gives 100 − 20 = 80 s, shown as 00:01:20.
-                    d2 = ts.TotalSeconds * m_nPolygonsToPost / m_nPolygonsProcessed
-                    d2 -= ts.TotalSeconds
+                    dSecsToGo = ts.TotalSeconds * m_nPolygonsToPost / m_nPolygonsProcessed
+                    dSecsToGo -= ts.TotalSeconds
                     ' CInt below would overflow past Integer.MaxValue, so a huge estimate shows an
                     ' error text instead.
-                    If d2 > Integer.MaxValue Then
+                    If dSecsToGo > Integer.MaxValue Then
                         labelTimeToGo.Text = "-- Error --"
                     Else
-                        Dim i2 As Integer, i0 As Integer, i1 As Integer, i3 As Integer
-                        i2 = CInt(d2)
-                        If i2 = 1 Then
-                            i2 = 0
+                        Dim nSecsToGo As Integer, nHours As Integer, nMinutes As Integer, nSecs As Integer
+                        nSecsToGo = CInt(dSecsToGo)
+                        If nSecsToGo = 1 Then
+                            nSecsToGo = 0
                         End If
                         ' Whole seconds are split into hours, minutes and seconds.
-                        i0 = i2 \ 3600
-                        i1 = (i2 - (i0 * 3600)) \ 60
-                        i3 = i2 Mod 60
-                        labelTimeToGo.Text = String.Format("{0:D2}:{1:D2}:{2:D2}", i0, i1, i3)
+                        nHours = nSecsToGo \ 3600
+                        nMinutes = (nSecsToGo - (nHours * 3600)) \ 60
+                        nSecs = nSecsToGo Mod 60
+                        labelTimeToGo.Text = String.Format("{0:D2}:{1:D2}:{2:D2}", nHours, nMinutes, nSecs)
                     End If
                 End If
             End If
