@@ -61,7 +61,7 @@ Public Class QuickMapPostPolyThread
 
         ' Get a count of the polygons to post ...
         '
-        Dim dictCounty As DictionaryEntry
+        Dim dictPoly As DictionaryEntry
         Dim nCount As Integer = 0
         Dim nPolygonsPosted As Integer = 0
         ' Single quotes in the code are doubled, so ab'c is sent as ab''c. A count of zero means
@@ -77,8 +77,8 @@ Public Class QuickMapPostPolyThread
         ' polygons.
         Dim listExtraCountyIntersections As New ArrayList()
         Dim PS As PolygonSelection
-        For Each dictCounty In m_Data.m_MemberPoly
-            PS = CType(dictCounty.Value, PolygonSelection)
+        For Each dictPoly In m_Data.m_MemberPoly
+            PS = CType(dictPoly.Value, PolygonSelection)
             If PS.m_bModified = True Then
                 nCount += 1
                 If m_Data.m_AppData.m_bPostExtraCountyIntersectionShapes = True Then
@@ -99,8 +99,8 @@ Public Class QuickMapPostPolyThread
         RaiseEvent PolygonsToPost(nCount)
 
 
-        For Each dictCounty In m_Data.m_MemberPoly
-            PS = CType(dictCounty.Value, PolygonSelection)
+        For Each dictPoly In m_Data.m_MemberPoly
+            PS = CType(dictPoly.Value, PolygonSelection)
             If PS.m_bModified = True Then
 				PostItem(m_Data.m_szST, m_Data.m_szCO, PS, nPolygonsPosted)
             End If
