@@ -155,9 +155,8 @@ Public Class QuickMapPolygonAdd
             ' The effective date may equal m_GS_EffectiveNow but not come before it; the expiry
             ' must be strictly later than the effective date.
             If m_GS_New_EffectiveDate.CompareTo(m_GS_EffectiveNow) < 0 Then
-                ' Style 48 shows an exclamation icon.
                 MsgBox(String.Format("Invalid Effective Date For New Polygons!{0}{0}" & _
-                        "Effective Date is Before NOW", ControlChars.CrLf), 48, "Operation Cancelled")
+                        "Effective Date is Before NOW", ControlChars.CrLf), MsgBoxStyle.Exclamation, "Operation Cancelled")
                 Return False
             End If
         End If
@@ -165,7 +164,7 @@ Public Class QuickMapPolygonAdd
         '  Ensure that the Expire Date is NOT earlier than or equal to the Effective Date.
         If m_GS_New_ExpireDate.CompareTo(EffectiveDateNewGrid()) <= 0 Then
             MsgBox(String.Format("Invalid Expire Date For New Polygons!{0}{0}" & _
-                    "Expire Date is Before Effective Date", ControlChars.CrLf), 48, "Operation Cancelled")
+                    "Expire Date is Before Effective Date", ControlChars.CrLf), MsgBoxStyle.Exclamation, "Operation Cancelled")
             Return False
         End If
 
@@ -200,8 +199,8 @@ Public Class QuickMapPolygonAdd
                 szMsg = "Abort Changes to Polygon?"
             End If
 
-            ' Style 36 is Yes/No buttons with a question icon; answering No keeps the dialog open.
-            If MsgBox(szMsg, 36, "Confirm") = MsgBoxResult.No Then
+            ' Answering No keeps the dialog open.
+            If MsgBox(szMsg, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Confirm") = MsgBoxResult.No Then
                 e.Cancel = True
                 Return
             End If

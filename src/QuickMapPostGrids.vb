@@ -165,7 +165,7 @@ Public Class QuickMapPostGrids
         ' m_bRunning is cleared only in the Stopped handler, so the form cannot close until the
         ' worker reports it has stopped.
         If (m_bRunning = True) Then
-            MsgBox(String.Format("Posting In Progress!{0}{0}Click Cancel to Stop", Chr(13) + Chr(10)), MsgBoxStyle.Exclamation)
+            MsgBox(String.Format("Posting In Progress!{0}{0}Click Cancel to Stop", vbCrLf), MsgBoxStyle.Exclamation)
             e.Cancel = True
         End If
     End Sub
