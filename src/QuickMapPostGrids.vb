@@ -45,7 +45,7 @@ Public Class QuickMapPostGrids
             ' Remaining time scales elapsed time by total over processed, then subtracts the time
             ' already spent. For example, 30 s elapsed with 10 of 40 processed gives 120 s total
             ' and 90 s to go, shown as 00:01:30.
-            nTotalSecsToGo = CDbl(elapsedTime.TotalSeconds) * CDbl(m_nGridsToPost) / CDbl(m_nGridsProcessed)
+            nTotalSecsToGo = elapsedTime.TotalSeconds * CDbl(m_nGridsToPost) / CDbl(m_nGridsProcessed)
             nTotalSecsToGo = nTotalSecsToGo - elapsedTime.TotalSeconds
 
             ' CInt would overflow past Integer.MaxValue, so an error text is shown instead.
