@@ -67,13 +67,13 @@ Partial Public Class QuickMapViewPolygonChanges
             Dim Polygon As PolygonSelection = DictionaryEntry.Value
             If (Polygon.m_bNewSelection = False) Then
                 If (Polygon.m_bModified) Then
-                    Dim pm_id As String = Polygon.m_nPolygonID.ToString
+                    Dim szPID As String = Polygon.m_nPolygonID.ToString
                     ' Negative IDs are shown as "(N/A)". Because the list sorts by this text as
                     ' strings, "10" sorts before "9".
                     If (Polygon.m_nPolygonID < 0) Then
-                        pm_id = "(N/A)"
+                        szPID = "(N/A)"
                     End If
-                    Dim listitem As ListViewItem = Me.ListViewModified.Items.Add(pm_id)
+                    Dim listitem As ListViewItem = Me.ListViewModified.Items.Add(szPID)
                     Dim listsubitem As ListViewItem.ListViewSubItem
                     ' Without this, the item's own style overrides the per-cell colours set below.
                     listitem.UseItemStyleForSubItems = False
