@@ -45,7 +45,7 @@ Public Class QuickMapPostGrids
             ' Remaining time scales elapsed time by total over processed, then subtracts the time
             ' already spent. For example, 30 s elapsed with 10 of 40 processed gives 120 s total
             ' and 90 s to go, shown as 00:01:30.
-            nTotalSecsToGo = CDbl(elapsedTime.TotalSeconds) * CDbl(m_nGridsToPost) / CDbl(m_nGridsProcessed)
+            nTotalSecsToGo = elapsedTime.TotalSeconds * CDbl(m_nGridsToPost) / CDbl(m_nGridsProcessed)
             nTotalSecsToGo = nTotalSecsToGo - elapsedTime.TotalSeconds
 
             ' CInt would overflow past Integer.MaxValue, so an error text is shown instead.
@@ -165,7 +165,7 @@ Public Class QuickMapPostGrids
         ' m_bRunning is cleared only in the Stopped handler, so the form cannot close until the
         ' worker reports it has stopped.
         If (m_bRunning = True) Then
-            MsgBox(String.Format("Posting In Progress!{0}{0}Click Cancel to Stop", Chr(13) + Chr(10)), MsgBoxStyle.Exclamation)
+            MsgBox(String.Format("Posting In Progress!{0}{0}Click Cancel to Stop", vbCrLf), MsgBoxStyle.Exclamation)
             e.Cancel = True
         End If
     End Sub
