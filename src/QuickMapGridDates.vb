@@ -133,12 +133,12 @@ Public Class QuickMapGridDates
     '--------------------------------------------------------------------------------------------
 
     '--------------------------------------------------------------------------------------------
-    '       ROUTINE:    CheckBox_CURRENT_ExpireIsNow_CheckedChanged
+    '       ROUTINE:    CheckBox_CURRENT_ExpireIsNever_CheckedChanged
     '--------------------------------------------------------------------------------------------
-    Private Sub CheckBox_CURRENT_ExpireIsNow_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox_CURRENT_ExpireIsNever.CheckedChanged
+    Private Sub CheckBox_CURRENT_ExpireIsNever_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox_CURRENT_ExpireIsNever.CheckedChanged
         UpdateUI()
     End Sub
-    ' ***** END OF ROUTINE :   CheckBox_CURRENT_ExpireIsNow_CheckedChanged
+    ' ***** END OF ROUTINE :   CheckBox_CURRENT_ExpireIsNever_CheckedChanged
     '--------------------------------------------------------------------------------------------
 
     '--------------------------------------------------------------------------------------------
