@@ -68,8 +68,8 @@ Public Class FormLoadDataThread
         Dim timespanCheck As New TimeSpan(1, 0, 0)
         Dim PreviousPolySelected As PolygonSelection = Nothing
         Dim CurrPoly As PolygonSelection = Nothing
-        Dim qrQuery As DataSet = Nothing
-        Dim grQuery As DataSet = Nothing
+        Dim gridQuery As DataSet = Nothing
+        Dim polyQuery As DataSet = Nothing
         Dim nGridlets As Integer = 255
         Dim nMemberCodeCount As Integer
         Dim szSQL As String
@@ -192,19 +192,19 @@ Public Class FormLoadDataThread
         End If
 
         szSQL = m_Param.m_AppData.GET_SQL_MEMBER_GRIDS(m_Param.m_bPolygonRemarks, m_Param.m_nMemberID, szFilter)
-        qrQuery = m_Param.m_AppData.m_Lanletra.GetSqlDs(szSQL, True)
-        If (qrQuery Is Nothing) Then
+        gridQuery = m_Param.m_AppData.m_Lanletra.GetSqlDs(szSQL, True)
+        If (gridQuery Is Nothing) Then
             m_szLastError = "Error Loading Member Grid Selections [1]"
             Return False
         End If
 
-        If (qrQuery.Tables.Count = 0) Then
+        If (gridQuery.Tables.Count = 0) Then
             m_szLastError = "Error Loading Member Grid Selections [2]"
             Return False
         End If
 
         ' The capacity is a sizing hint only; filtered rows leave it partly unused.
-        m_Param.m_MemberGrids = New Hashtable(qrQuery.Tables(0).Rows.Count + 1)
+        m_Param.m_MemberGrids = New Hashtable(gridQuery.Tables(0).Rows.Count + 1)
 
         Dim dTime As DateTime = DateTime.Now
         Dim CheckTimeout As DateTime = dTime.Subtract(timespanCheck)
@@ -220,7 +220,7 @@ Public Class FormLoadDataThread
         Dim bDisplayGrid As Boolean
 
 
-        For Each dataRow In qrQuery.Tables(0).Rows
+        For Each dataRow In gridQuery.Tables(0).Rows
             szGridName = CType(dataRow.Item("name"), String)
             If m_Param.m_AppData.Gridlets Then
                 nGridlets = CType(dataRow.Item("gridlet"), Integer)
@@ -263,8 +263,8 @@ Public Class FormLoadDataThread
         Next
 
         dataRow = Nothing
-        qrQuery.Dispose()
-        qrQuery = Nothing
+        gridQuery.Dispose()
+        gridQuery = Nothing
 
         RaiseEvent StatusUpdate(String.Format("Getting {0} Polygons", m_Param.m_szMemberCode))
 
@@ -281,19 +281,19 @@ Public Class FormLoadDataThread
                         "ORDER BY SH.[polygon_id], V.[sequence]", _
                             m_Param.m_nMemberID, Replace(m_Param.m_szST, "'", "''"), Replace(m_Param.m_szCO, "'", "''"))
 
-        grQuery = m_Param.m_AppData.m_Lanletra.GetSqlDs(szSQL, True)
-        If (grQuery Is Nothing) Then
+        polyQuery = m_Param.m_AppData.m_Lanletra.GetSqlDs(szSQL, True)
+        If (polyQuery Is Nothing) Then
             m_szLastError = "Error Loading Member Polygon Selections [1]"
             Return False
         End If
 
-        If (grQuery.Tables.Count = 0) Then
+        If (polyQuery.Tables.Count = 0) Then
             m_szLastError = "Error Loading Member Polygon Selections [2]"
             Return False
         End If
 
-        m_Param.m_MemberPoly = New Hashtable(grQuery.Tables(0).Rows.Count + 1)
-        m_Param.m_MemberPolyUnmodified = New Hashtable(grQuery.Tables(0).Rows.Count + 1)
+        m_Param.m_MemberPoly = New Hashtable(polyQuery.Tables(0).Rows.Count + 1)
+        m_Param.m_MemberPolyUnmodified = New Hashtable(polyQuery.Tables(0).Rows.Count + 1)
 
         Dim nID As Long
         Dim dLat As Double
@@ -305,7 +305,7 @@ Public Class FormLoadDataThread
         ' The query orders rows by polygon_id and then sequence, so all rows of one polygon arrive
         ' together. A new ID closes the previous polygon; without that order, one ID would be
         ' added twice and Hashtable.Add would throw.
-        For Each dataRow In grQuery.Tables(0).Rows
+        For Each dataRow In polyQuery.Tables(0).Rows
             nID = CType(dataRow.Item("polygon_id"), Long)
 
             bFirstPolygon = True
@@ -429,8 +429,8 @@ Public Class FormLoadDataThread
         End If
 
         dataRow = Nothing
-        grQuery.Dispose()
-        grQuery = Nothing
+        polyQuery.Dispose()
+        polyQuery = Nothing
 
 
         'Create the MemberPolyUnmodified collection
