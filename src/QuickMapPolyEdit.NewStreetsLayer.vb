@@ -93,44 +93,44 @@ Partial Public Class QuickMapPolyEdit
       Next
     Next
 
-    Dim clrCave As Color = Color.Maroon
-    Dim clrOortCloud As Color = Color.PaleVioletRed
-    Dim clrJupiter As Color = Color.Red
-    Dim clrSpaceship As Color = Color.Red
+    Dim clrInterstate As Color = Color.Maroon
+    Dim clrStateHighway As Color = Color.PaleVioletRed
+    Dim clrCountyRoad As Color = Color.Red
+    Dim clrLocalStreet As Color = Color.Red
 
     For Each oMapLine As MapLine In oMapLines.Values
       For Each oMapPoints As MapPoints In oMapLine.Parts.Part
         Select Case oMapLine.Name.Split(":")(1)
           Case "A1"
             If nTempAltitude < 1000 Then
-              p.Color = clrCave
+              p.Color = clrInterstate
               p.Width = 7
             Else
-              p.Color = clrCave
+              p.Color = clrInterstate
               p.Width = 5
             End If
             gOrthoStreetsNewStreetsLayer.DrawLines(p, oMapPoints.ToPixPointF(m_MapCoords))
           Case "A2" : If nTempAltitude < 1000 Then
-              p.Color = clrOortCloud
+              p.Color = clrStateHighway
               p.Width = 6
             Else
-              p.Color = clrOortCloud
+              p.Color = clrStateHighway
               p.Width = 4
             End If
             gOrthoStreetsNewStreetsLayer.DrawLines(p, oMapPoints.ToPixPointF(m_MapCoords))
           Case "A3" : If nTempAltitude < 1000 Then
-              p.Color = clrJupiter
+              p.Color = clrCountyRoad
               p.Width = 4
             Else
-              p.Color = clrJupiter
+              p.Color = clrCountyRoad
               p.Width = 2
             End If
             gOrthoStreetsNewStreetsLayer.DrawLines(p, oMapPoints.ToPixPointF(m_MapCoords))
           Case Else : If nTempAltitude < 1000 Then
-              p.Color = clrSpaceship
+              p.Color = clrLocalStreet
               p.Width = 5
             Else
-              p.Color = clrSpaceship
+              p.Color = clrLocalStreet
               p.Width = 1
             End If
             gOrthoStreetsNewStreetsLayer.DrawLines(p, oMapPoints.ToPixPointF(m_MapCoords))
