@@ -138,18 +138,18 @@ Partial Public Class QuickMapPolyEdit
       Next
     Next
 
-    Dim oMapPointsFromGraphics As New ArrayList
+    Dim oColliders As New ArrayList
     Dim label_brush As SolidBrush = New SolidBrush(Color.Black)
     For Each oMapLine As MapLine In oMapLines.Values
       Dim estreetfullname As String = oMapLine.Name.Split(":")(0).Trim ' Fullname
-      Dim streetAltitude As String = oMapLine.Name.Split(":")(1).Trim '  A1, A2, A3, A4.
+      Dim streetClass As String = oMapLine.Name.Split(":")(1).Trim '  A1, A2, A3, A4.
       ' The third name field must be numeric (0 or 1 after the replace above), or this conversion
       ' throws.
-      Dim iOneWay As Integer = oMapLine.Name.Split(":")(2).Trim
+      Dim iIsAlt As Integer = oMapLine.Name.Split(":")(2).Trim
 
       ' An empty name means no label: class 4 names are hidden above 3000, and every name is
       ' hidden above 10000.
-      If nTempAltitude > 3000 And streetAltitude.EndsWith("4") Then
+      If nTempAltitude > 3000 And streetClass.EndsWith("4") Then
         estreetfullname = "" ' Totally filter them out.
       End If
       If nTempAltitude > 10000 Then
@@ -196,7 +196,7 @@ Partial Public Class QuickMapPolyEdit
             Dim text_font_name As String = "Arial"
             Dim text_font_size As Integer = 0
             Dim text_font_style As FontStyle
-            Select Case streetAltitude.Substring(1)
+            Select Case streetClass.Substring(1)
               Case "1"
                 text_font_size = 18
                 text_font_style = FontStyle.Bold
@@ -254,11 +254,11 @@ Partial Public Class QuickMapPolyEdit
             Dim bFoundStreetNameCollision As Boolean = False
             Dim bCanAttemptToDrawDegradedStreetName As Boolean = True
 
-            Dim ore_path_bounds As RectangleF
+            Dim visible_path_bounds As RectangleF
             Dim pathbounds As RectangleF
 
-            ore_path_bounds = RectangleF.Intersect((New RectangleF(0, 0, Map.Width, Map.Height)), draw_path.GetBounds)
-            If (ore_path_bounds.Height < draw_path.GetBounds.Height / 2) Or (ore_path_bounds.Width < draw_path.GetBounds.Width / 2) Then ' At least half of street name must be within bounds of the map.
+            visible_path_bounds = RectangleF.Intersect((New RectangleF(0, 0, Map.Width, Map.Height)), draw_path.GetBounds)
+            If (visible_path_bounds.Height < draw_path.GetBounds.Height / 2) Or (visible_path_bounds.Width < draw_path.GetBounds.Width / 2) Then ' At least half of street name must be within bounds of the map.
               bAbleToDrawStreetName = False : bCanAttemptToDrawDegradedStreetName = False
             Else
               pathbounds = draw_path.GetBounds
@@ -269,7 +269,7 @@ Partial Public Class QuickMapPolyEdit
               ' Example: on an 800x600 map that is 200 px horizontally and 150 px vertically on
               ' each side.
               pathboundsExpanded.Inflate(Map.Width / 4, Map.Height / 4) ' Inflate to this amount to check for collisions especially for non-A1 streets.
-              For Each oCollider As collider In oMapPointsFromGraphics
+              For Each oCollider As collider In oColliders
                 If pathbounds.IntersectsWith(oCollider.rect) Then ' Collision
                   bAbleToDrawStreetName = False
                   Exit For
@@ -291,11 +291,11 @@ Partial Public Class QuickMapPolyEdit
               Dim omapcollider As New collider
               omapcollider.name = estreetfullname
               omapcollider.rect = draw_path.GetBounds
-              oMapPointsFromGraphics.Add(omapcollider)
+              oColliders.Add(omapcollider)
               draw_path.Dispose()
               ' Only one label is drawn per line, on the first segment where it fits.
               Exit For
-            ElseIf bCanAttemptToDrawDegradedStreetName And (Not bFoundStreetNameCollision) And (Not bDrawDegraded) And CBool(IIf(nTempAltitude < 1500, 0, IIf(iOneWay = 0, 1, 0))) Then
+            ElseIf bCanAttemptToDrawDegradedStreetName And (Not bFoundStreetNameCollision) And (Not bDrawDegraded) And CBool(IIf(nTempAltitude < 1500, 0, IIf(iIsAlt = 0, 1, 0))) Then
               draw_path.Dispose()
               estreetfullname = Proper(StreetRoot(estreetfullname))
               bDrawDegraded = True
@@ -331,22 +331,22 @@ Partial Public Class QuickMapPolyEdit
         If (bBuildingValidStreetName) And estreetfullname.Length <= 4 Then
           Dim iconcolor As Color
           Dim iconcptsize As Integer
-          Dim iconemf As Icon
+          Dim iconShield As Icon
 
           Select Case oMapLine.Name.Split(":")(1).Trim
             Case "A1"
               iconcolor = Color.White
               iconcptsize = 10
               ' Icons are embedded resources looked up relative to this form's type.
-              iconemf = New Icon(Me.GetType(), "icoMapInterstate.ico")
+              iconShield = New Icon(Me.GetType(), "icoMapInterstate.ico")
             Case "A2"
               iconcolor = Color.Black
               iconcptsize = 10
-              iconemf = New Icon(Me.GetType(), "icoMapStateHighway.ico")
+              iconShield = New Icon(Me.GetType(), "icoMapStateHighway.ico")
             Case Else
               iconcolor = Color.Black
               iconcptsize = 10
-              iconemf = New Icon(Me.GetType(), "icoMapCountyRoad.ico")
+              iconShield = New Icon(Me.GetType(), "icoMapCountyRoad.ico")
           End Select
 
           Dim pntsoriginal As PolyMap.MapLineSegment()
@@ -357,17 +357,17 @@ Partial Public Class QuickMapPolyEdit
           End If
 
           For Each pntoriginal As PolyMap.MapLineSegment In pntsoriginal
-            Dim i_assf As Integer = 0
+            Dim nTries As Integer = 0
             Dim oPtPixF As PointF = pntoriginal.MidPoint.ToPixPointF(m_MapCoords)
             ' Tries the segment midpoint, then Point1, then Point2. Each candidate is shifted by
             ' half the icon size so the icon is centered on it.
             While True
 
-              oPtPixF.X -= iconemf.Width / 2
-              oPtPixF.Y -= iconemf.Height / 2
+              oPtPixF.X -= iconShield.Width / 2
+              oPtPixF.Y -= iconShield.Height / 2
 
-              Dim rect_ As New RectangleF(oPtPixF.X, oPtPixF.Y, iconemf.Width, iconemf.Height)
-              Dim rect_expanded As New RectangleF(oPtPixF.X, oPtPixF.Y, iconemf.Width, iconemf.Height)
+              Dim rect_ As New RectangleF(oPtPixF.X, oPtPixF.Y, iconShield.Width, iconShield.Height)
+              Dim rect_expanded As New RectangleF(oPtPixF.X, oPtPixF.Y, iconShield.Width, iconShield.Height)
               ' The 5 px margin is stored as the collider, which keeps other labels and shields
               ' off the shield's edge.
               rect_.Inflate(5, 5)
@@ -381,7 +381,7 @@ Partial Public Class QuickMapPolyEdit
                 bAbleToDrawStreetNumber = False
               Else
 
-                For Each omapcollider As collider In oMapPointsFromGraphics
+                For Each omapcollider As collider In oColliders
                   If omapcollider.rect.IntersectsWith(rect_) Then
                     bAbleToDrawStreetNumber = False
                     Exit For
@@ -395,26 +395,26 @@ Partial Public Class QuickMapPolyEdit
               End If
 
               If bAbleToDrawStreetNumber Then
-                Dim u_ As New collider
-                u_.name = estreetfullname
-                u_.rect = rect_
-                oMapPointsFromGraphics.Add(u_)
-                gOrthoStreetsNewStreetsLayer.DrawIcon(iconemf, CInt(oPtPixF.X), CInt(oPtPixF.Y))
+                Dim oShieldCollider As New collider
+                oShieldCollider.name = estreetfullname
+                oShieldCollider.rect = rect_
+                oColliders.Add(oShieldCollider)
+                gOrthoStreetsNewStreetsLayer.DrawIcon(iconShield, CInt(oPtPixF.X), CInt(oPtPixF.Y))
 
                 Dim gp As New Drawing2D.GraphicsPath()
                 gp.AddString(estreetfullname, New FontFamily("Arial"), CInt(FontStyle.Bold), CSng(iconcptsize - 2), oPtPixF, StringFormat.GenericTypographic)
 
                 Dim fontShield As New Font("Arial", iconcptsize, FontStyle.Bold)
                 Dim brushShield As New SolidBrush(iconcolor)
-                gOrthoStreetsNewStreetsLayer.DrawString(estreetfullname, fontShield, brushShield, (oPtPixF.X + (iconemf.Width / 2) - gp.GetBounds.Width), oPtPixF.Y + (iconemf.Height / 4))
+                gOrthoStreetsNewStreetsLayer.DrawString(estreetfullname, fontShield, brushShield, (oPtPixF.X + (iconShield.Width / 2) - gp.GetBounds.Width), oPtPixF.Y + (iconShield.Height / 4))
                 fontShield.Dispose() : brushShield.Dispose()
                 gp.Dispose()
                 ' Leaves the segment loop, so each line gets at most one shield.
                 Exit For
               End If
 
-              i_assf += 1
-              Select Case i_assf
+              nTries += 1
+              Select Case nTries
                 Case 1
                   oPtPixF = pntoriginal.Point1.ToPixPointF(m_MapCoords)
                 Case 2
@@ -425,7 +425,7 @@ Partial Public Class QuickMapPolyEdit
 
             End While
           Next
-          iconemf.Dispose()
+          iconShield.Dispose()
         End If '- if (bBuildingValidStreetName)
       End If 'ENDIF A1 A2 A3
     Next
