@@ -180,7 +180,7 @@ Partial Public Class QuickMapPolyEdit
         For Each oLine As PolyMap.MapLine In oLines.Values
             Dim szStreetName As String = oLine.Name.Split(":"c)(0).Trim
             Dim szStreetType As String = oLine.Name.Split(":"c)(1).Trim
-            Dim nPrivate As Integer = oLine.Name.Split(":"c)(2).Trim
+            Dim nIsAlt As Integer = oLine.Name.Split(":"c)(2).Trim
             ' Names of types ending in 4 are hidden above 3000; all names are hidden above 10000.
             If nAltitude > 3000 And (szStreetType.EndsWith("4")) Then szStreetName = ""
             If nAltitude > 10000 Then szStreetName = ""
@@ -284,17 +284,17 @@ Partial Public Class QuickMapPolyEdit
                         oMx.Dispose() : oFont.Dispose() : oSF.Dispose()
 
                         Dim bDrawThis As Boolean = True
-                        Dim bMakeThick As Boolean = False
-                        Dim bSimplyBit As Boolean = True
+                        Dim bNameRepeated As Boolean = False
+                        Dim bCanShorten As Boolean = True
 
                         '-----------------------
                         'Check for Conflict
                         Dim rctOrigIntersect As RectangleF = RectangleF.Intersect(New RectangleF(0, 0, Map.Width, Map.Height), myGraphicsPath.GetBounds)
                         ' A label with less than half its width or height on the map is skipped.
-                        ' bSimplyBit=False also blocks the shortened-name retry.
+                        ' bCanShorten=False also blocks the shortened-name retry.
                         If rctOrigIntersect.Height < myGraphicsPath.GetBounds.Height / 2 Or rctOrigIntersect.Width < myGraphicsPath.GetBounds.Width / 2 Then
                             bDrawThis = False
-                            bSimplyBit = False
+                            bCanShorten = False
                         Else
                             Dim rctOrig As RectangleF = myGraphicsPath.GetBounds
                             Dim rctOrigBuffer As RectangleF = myGraphicsPath.GetBounds
@@ -303,7 +303,7 @@ Partial Public Class QuickMapPolyEdit
                             ' placed.
                             rctOrig.Inflate(-2, -2)
                             ' The same name within a quarter of the map size counts as a repeat.
-                            ' bMakeThick then stops the retry, since a shorter name would still be
+                            ' bNameRepeated then stops the retry, since a shorter name would still be
                             ' a repeat.
                             rctOrigBuffer.Inflate(Map.Width / 4, Map.Height / 4)
 
@@ -315,7 +315,7 @@ Partial Public Class QuickMapPolyEdit
                                     rctOrigBuffer.IntersectsWith(oColliderX.rect) _
                                  Then
                                     bDrawThis = False
-                                    bMakeThick = True
+                                    bNameRepeated = True
                                     Exit For
                                 End If
                             Next
@@ -339,7 +339,7 @@ Partial Public Class QuickMapPolyEdit
                         ' Retries once, with the shortened name, only at altitude >= 1500, with
                         ' isalt=0, when the label was on the map and was not a repeat. bNoRoom
                         ' makes the second pass exit.
-                        If Not ((Not bNoRoom AndAlso (nAltitude >= 1500 And nPrivate = 0)) And bSimplyBit And Not bMakeThick) Then
+                        If Not ((Not bNoRoom AndAlso (nAltitude >= 1500 And nIsAlt = 0)) And bCanShorten And Not bNameRepeated) Then
                             Exit Do
                         End If
 
