@@ -488,12 +488,12 @@ Partial Public Class QuickMapPolyEdit
                 ' into ",". It is clipped to the map view so the label lands on the visible piece
                 ' only.
                 Dim PMarker As New PolyMap.MapPoly(gd.Name & "," & PolyPart.ToString.Replace(":", ","))
-                Dim PDoughnut As PolyMap.MapPoly = PMarker.Intersection(m_MapCoords.ToPolygon())
-                If PDoughnut Is Nothing = False Then
+                Dim PMarkerInView As PolyMap.MapPoly = PMarker.Intersection(m_MapCoords.ToPolygon())
+                If PMarkerInView Is Nothing = False Then
                     ' Labels for m_TRS show only below altitude 10000, while m_TR labels below
                     ' show up to 25000.
                     If m_nAltitude < 10000 Then
-                        Map_DrawTextGDI(PDoughnut, G, True, Color.White.ToArgb, Color.DarkOrchid.ToArgb)
+                        Map_DrawTextGDI(PMarkerInView, G, True, Color.White.ToArgb, Color.DarkOrchid.ToArgb)
                     End If
                 End If
             Next
@@ -504,10 +504,10 @@ Partial Public Class QuickMapPolyEdit
             For Each PolyPart In gd.Parts.Part
                 G.DrawPolygon(gd.Pen, PolyPart.ToPixPointF(m_MapCoords))
                 Dim PMarker As New PolyMap.MapPoly(gd.Name & "," & PolyPart.ToString.Replace(":", ","))
-                Dim PDoughnut As PolyMap.MapPoly = PMarker.Intersection(m_MapCoords.ToPolygon())
-                If PDoughnut Is Nothing = False Then
+                Dim PMarkerInView As PolyMap.MapPoly = PMarker.Intersection(m_MapCoords.ToPolygon())
+                If PMarkerInView Is Nothing = False Then
                     If m_nAltitude <= 25000 Then
-                        Map_DrawTextGDI(PDoughnut, G, True, Color.Black.ToArgb, Color.Yellow.ToArgb)
+                        Map_DrawTextGDI(PMarkerInView, G, True, Color.Black.ToArgb, Color.Yellow.ToArgb)
                     End If
                 End If
             Next
