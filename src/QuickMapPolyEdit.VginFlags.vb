@@ -42,7 +42,7 @@ Partial Public Class QuickMapPolyEdit
         ' go and get the VGIN ortho as background to the map
         ' caller should be in the MapPolyEdit coords
         ' Added the transparency change routine - will work on new image if txtImageTransparency opacity does not exist
-        Dim Btmx, Btmy As Double
+        Dim dEast, dNorth As Double
         Dim Mapserv2 As VBMP2006_2007_MapServer
         Dim defMapDescription As MapDescription
         Dim serverInfoN As MapServerInfo
@@ -91,12 +91,12 @@ Partial Public Class QuickMapPolyEdit
 
             ' VA_SPC takes latitude then longitude, so Y goes first. North grows upward, so the
             ' top-left corner gives XMin/YMax and the bottom-right gives XMax/YMin.
-            VA_SPC(MapRect.TopLeft.Y, MapRect.TopLeft.X, Btmx, Btmy)
-            Myenv.XMin = Btmx
-            Myenv.YMax = Btmy
-            VA_SPC(MapRect.BottomRight.Y, MapRect.BottomRight.X, Btmx, Btmy)
-            Myenv.XMax = Btmx
-            Myenv.YMin = Btmy
+            VA_SPC(MapRect.TopLeft.Y, MapRect.TopLeft.X, dEast, dNorth)
+            Myenv.XMin = dEast
+            Myenv.YMax = dNorth
+            VA_SPC(MapRect.BottomRight.Y, MapRect.BottomRight.X, dEast, dNorth)
+            Myenv.XMax = dEast
+            Myenv.YMin = dNorth
 
             Mytrunc = New MapExtent()
             Mytrunc.Extent = Myenv
