@@ -69,11 +69,11 @@ Partial Public Class QuickMapPolyEdit
         imgOld.Dispose()
     End Sub
 
-    Friend Sub btnJumpToOupsQuad_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnJumpToLorvemexQuad.Click
+    Friend Sub btnJumpToLorvemexQuad_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnJumpToLorvemexQuad.Click
         Dim quad As CLorvemexQuad = Nothing
         Dim poly As MapPoly
         Dim pt As MapPoint
-        Dim oupsquad As CLorvemexQuad
+        Dim lorvemexquad As CLorvemexQuad
         Dim szQuad As String
         Dim counter As Integer
 
@@ -83,10 +83,10 @@ Partial Public Class QuickMapPolyEdit
                 MsgBox("Please enter a quad name.", MsgBoxStyle.Information)
                 Exit Sub
             End If
-            For Each oupsquad In m_Data.m_LORVEMEX_Quads
+            For Each lorvemexquad In m_Data.m_LORVEMEX_Quads
                 ' The typed text is upper-cased, but m_szNumber is compared as stored.
-                If oupsquad.m_szNumber = szQuad Then
-                    quad = oupsquad
+                If lorvemexquad.m_szNumber = szQuad Then
+                    quad = lorvemexquad
                 End If
             Next
             'now if we have enter text rather than a quad name
@@ -95,9 +95,9 @@ Partial Public Class QuickMapPolyEdit
             ' A unique partial match on the quad name overrides the exact number match found
             ' above. More than one partial match rejects the search even if a number matched
             ' exactly. With no partial match, the number match stands.
-            For Each oupsquad In m_Data.m_LORVEMEX_Quads
-                If oupsquad.m_szQuad.ToUpper.IndexOf(szQuad) >= 0 Then
-                    quad = oupsquad
+            For Each lorvemexquad In m_Data.m_LORVEMEX_Quads
+                If lorvemexquad.m_szQuad.ToUpper.IndexOf(szQuad) >= 0 Then
+                    quad = lorvemexquad
                     counter += 1
                 End If
             Next

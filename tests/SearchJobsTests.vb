@@ -52,7 +52,7 @@ Partial Public Class ServerJobsTests
             Dim jump = Function(szTyped As String) As String
                            ed.ComboBoxLorvemexQuad.SelectedIndex = -1
                            ed.ComboBoxLorvemexQuad.Text = szTyped
-                           ed.btnJumpToOupsQuad_Click(Nothing, EventArgs.Empty)
+                           ed.btnJumpToLorvemexQuad_Click(Nothing, EventArgs.Empty)
                            Return CType(ed.ComboBoxLorvemexQuad.SelectedItem, CLorvemexQuad).m_szNumber
                        End Function
             Assert.Equal("101", jump("101"))
