@@ -436,7 +436,6 @@ Partial Public Class QuickMapPolyEdit
                 If Not oPolySel.m_bModified Then
                     If oPolySel.m_nPolygonID_BeforePost <> 0 Then
 
-                        'PLAN
                         'make a PolySelection FROM oPolySel
                         'find the OLD ID within m_MemberPolyUnmodified, remove it, add new one
                         'find the OLD ID within m_MemberPoly, remove it, add new one
