@@ -388,7 +388,7 @@ Partial Public Class QuickMapPolyEdit
                     ' simplified.
                     If oNewPoly.AreaInMiles > 0.001 Then
                         'if area is reasonably large then simplify polygon
-                        oNewPoly = CType(oNewPoly.Simplify(0.000005), MapPoly)
+                        oNewPoly = oNewPoly.Simplify(0.000005)
                     End If
 
                 Case 2
@@ -400,7 +400,7 @@ Partial Public Class QuickMapPolyEdit
                     oNewPoly = New MapPoly(oLineSeg.Buffer(Me.BufferDistance / FEET_PER_MILE, True))
                     If oNewPoly.AreaInMiles > 0.001 Then
                         'if area is reasonably large then simplify polygon
-                        oNewPoly = CType(oNewPoly.Simplify(0.000005), MapPoly)
+                        oNewPoly = oNewPoly.Simplify(0.000005)
                     End If
                 ' Three or more clicks are joined as drawn into one ring, with no buffer.
                 Case Is >= 3
@@ -416,7 +416,7 @@ Partial Public Class QuickMapPolyEdit
                     oNewPoly = New PolyMap.MapPoly(New PolyMap.MapParts(oMapPoints, ""), "")
                     'if area is reasonably large then simplify polygon
                     If oNewPoly.AreaInMiles > 0.001 Then
-                        oNewPoly = CType(oNewPoly.Simplify(0.000005), MapPoly)
+                        oNewPoly = oNewPoly.Simplify(0.000005)
                     End If
 
                     ' The crossing test runs after simplification, so a crossing brought in by
@@ -581,7 +581,7 @@ Partial Public Class QuickMapPolyEdit
             End If
             Dim oNewPoly As PolyMap.MapPoly
             'its not complex so convert it to a buffered polygon
-            oNewPoly = CType(oMapLine.Buffer(BufferDistance / FEET_PER_MILE, True), MapPoly).Simplify(0.0002)
+            oNewPoly = oMapLine.Buffer(BufferDistance / FEET_PER_MILE, True).Simplify(0.0002)
             ' Leaving here keeps the line mode and the clicked points.
             If oNewPoly Is Nothing Then
                 Exit Sub

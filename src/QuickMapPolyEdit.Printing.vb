@@ -211,8 +211,8 @@ Partial Public Class QuickMapPolyEdit
             scale = scaleY
         End If
 
-        destWidth = CType(bmpX * scale, Single)
-        destHeight = CType(bmpY * scale, Single)
+        destWidth = bmpX * scale
+        destHeight = bmpY * scale
 
 
         ' The image is anchored at the top-left of the remaining area and is not centred.
