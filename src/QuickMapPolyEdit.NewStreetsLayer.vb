@@ -44,7 +44,7 @@ Partial Public Class QuickMapPolyEdit
         ' keeps keys unique, because SortedList rejects duplicate keys. Example: a 0.5-mile
         ' non-alternate line added third gets key 0 + 2640 + 0.00003. The fraction stays below 1
         ' only while fewer than 100,000 lines are added.
-        oMapLines.Add(IIf(oNewMapLine.Name.EndsWith(":1"), 1000000, 0) + Int(oNewMapLine.LengthInMiles() * 5280) + (nMapLineCount / 100000), oNewMapLine)
+        oMapLines.Add(IIf(oNewMapLine.Name.EndsWith(":1"), 1000000, 0) + Int(oNewMapLine.LengthInMiles() * FEET_PER_MILE) + (nMapLineCount / 100000), oNewMapLine)
         nMapLineCount += 1
       End If
     Next
@@ -171,7 +171,7 @@ Partial Public Class QuickMapPolyEdit
         For Each v As PolyMap.MapLineSegment In pntsoriginal
           ' Key is 1,000,000 minus the length in feet, so the longest segments come first.
           ' Example: a 0.1-mile segment (528 ft) added first gets key 999472.00001.
-          oMapLineSegments.Add(1000000 - Int(v.LengthInMiles() * 5280) + (nSegmentCount / 100000), v)
+          oMapLineSegments.Add(1000000 - Int(v.LengthInMiles() * FEET_PER_MILE) + (nSegmentCount / 100000), v)
           nSegmentCount += 1
         Next
         ' Try the largest segments first to draw the string on.

@@ -54,7 +54,7 @@ Partial Public Class QuickMapPolyEdit
                 ' example, the 3rd line, 0.5 mi long with isalt=0, gets 2640.00003.
                 oLines.Add(
                     (IIf(oLine.Name.EndsWith(":1"), 1000000, 0) + _
-                     Int(oLine.LengthInMiles * 5280)) + _
+                     Int(oLine.LengthInMiles * FEET_PER_MILE)) + _
                      (n / 100000), oLine)
                 n += 1
             End If
@@ -201,7 +201,7 @@ Partial Public Class QuickMapPolyEdit
                     ' first. The nSeg fraction keeps keys unique.
                     oSegSort.Add(
                         (1000000 _
-                        - Int(oSeg.LengthInMiles * 5280) _
+                        - Int(oSeg.LengthInMiles * FEET_PER_MILE) _
                         + (nSeg / 100000)
                         ),
                         oSeg)
