@@ -113,7 +113,7 @@ Partial Class QuickMapPolyEdit
         Me.tbImageGreen = New System.Windows.Forms.TrackBar
         Me.Label35 = New System.Windows.Forms.Label
         Me.tbImageBlue = New System.Windows.Forms.TrackBar
-        Me.lbl235243 = New System.Windows.Forms.Label
+        Me.lblGamma = New System.Windows.Forms.Label
         Me.tbImageGamma = New System.Windows.Forms.TrackBar
         Me.txtImageGreen = New System.Windows.Forms.TextBox
         Me.txtImageBlue = New System.Windows.Forms.TextBox
@@ -1177,7 +1177,7 @@ Partial Class QuickMapPolyEdit
         Me.GroupBox1.Controls.Add(Me.tbImageGreen)
         Me.GroupBox1.Controls.Add(Me.Label35)
         Me.GroupBox1.Controls.Add(Me.tbImageBlue)
-        Me.GroupBox1.Controls.Add(Me.lbl235243)
+        Me.GroupBox1.Controls.Add(Me.lblGamma)
         Me.GroupBox1.Controls.Add(Me.tbImageGamma)
         Me.GroupBox1.Controls.Add(Me.txtImageGreen)
         Me.GroupBox1.Controls.Add(Me.txtImageBlue)
@@ -1255,14 +1255,14 @@ Partial Class QuickMapPolyEdit
         Me.tbImageBlue.TabIndex = 5
         Me.tbImageBlue.Value = 10
         '
-        'lbl235243
+        'lblGamma
         '
-        Me.lbl235243.Location = New System.Drawing.Point(8, 168)
-        Me.lbl235243.Name = "lbl235243"
-        Me.lbl235243.Size = New System.Drawing.Size(48, 24)
-        Me.lbl235243.TabIndex = 9
-        Me.lbl235243.Text = "Gamma"
-        Me.lbl235243.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.lblGamma.Location = New System.Drawing.Point(8, 168)
+        Me.lblGamma.Name = "lblGamma"
+        Me.lblGamma.Size = New System.Drawing.Size(48, 24)
+        Me.lblGamma.TabIndex = 9
+        Me.lblGamma.Text = "Gamma"
+        Me.lblGamma.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'tbImageGamma
         '

@@ -39,7 +39,7 @@ Partial Public Class QuickMapPolyEdit
     Private WithEvents tbImageGreen As TrackBar
     Private WithEvents Label35 As Label
     Friend WithEvents btnSwapStreetAndCross As System.Windows.Forms.Button
-    Private WithEvents lbl235243 As System.Windows.Forms.Label
+    Private WithEvents lblGamma As System.Windows.Forms.Label
     Private WithEvents Label36 As System.Windows.Forms.Label
     Private WithEvents tbImageTransparency As System.Windows.Forms.TrackBar
     Friend WithEvents txtSearch_State As System.Windows.Forms.TextBox
