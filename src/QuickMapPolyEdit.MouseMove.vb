@@ -150,16 +150,16 @@ Partial Public Class QuickMapPolyEdit
                 If (m_PolyWorkArea.Count > 1) Then
                     ' Lines drawn through CreateGraphics are lost when the PictureBox repaints, so
                     ' the committed edges are redrawn on every move.
-                    Dim IBMGraphics As Graphics
-                    IBMGraphics = Map.CreateGraphics
+                    Dim oGraphics As Graphics
+                    oGraphics = Map.CreateGraphics
                     Dim penLine As New Pen(System.Drawing.Color.Red, 3)
                     For i = 1 To m_PolyWorkArea.Count - 1
                         ptCur = m_PolyWorkArea.Item(i)
                         ptLast = m_PolyWorkArea.Item(i + 1)
-                        IBMGraphics.DrawLine(penLine, ptCur, ptLast)
+                        oGraphics.DrawLine(penLine, ptCur, ptLast)
                     Next
                     penLine.Dispose()
-                    IBMGraphics.Dispose()
+                    oGraphics.Dispose()
                 End If
 
                 'Modify the appearance of the mouse cursor
@@ -245,16 +245,16 @@ Partial Public Class QuickMapPolyEdit
 
                 'Finally, if we have multiple points in the line, draw the Paired line segments
                 If (m_PolyWorkArea.Count > 1) Then
-                    Dim IBMGraphics As Graphics
-                    IBMGraphics = Map.CreateGraphics
+                    Dim oGraphics As Graphics
+                    oGraphics = Map.CreateGraphics
                     Dim penLine As New Pen(System.Drawing.Color.Red, 3)
                     For i = 1 To m_PolyWorkArea.Count - 1
                         ptCur = m_PolyWorkArea.Item(i)
                         ptLast = m_PolyWorkArea.Item(i + 1)
-                        IBMGraphics.DrawLine(penLine, ptCur, ptLast)
+                        oGraphics.DrawLine(penLine, ptCur, ptLast)
                     Next
                     penLine.Dispose()
-                    IBMGraphics.Dispose()
+                    oGraphics.Dispose()
                 End If
 
                 Exit Sub
@@ -402,16 +402,16 @@ Partial Public Class QuickMapPolyEdit
                 End If
 
                 If (m_Measures.Count > 1) Then
-                    Dim IBMGraphics As Graphics
-                    IBMGraphics = Map.CreateGraphics
+                    Dim oGraphics As Graphics
+                    oGraphics = Map.CreateGraphics
                     Dim penLine As New Pen(System.Drawing.Color.Yellow, 3)
                     For i = 1 To m_Measures.Count - 1
                         pt1 = m_Measures.Item(i)
                         pt2 = m_Measures.Item(i + 1)
-                        IBMGraphics.DrawLine(penLine, pt1, pt2)
+                        oGraphics.DrawLine(penLine, pt1, pt2)
                     Next
                     penLine.Dispose()
-                    IBMGraphics.Dispose()
+                    oGraphics.Dispose()
                 End If
 
                 Exit Sub
@@ -474,14 +474,14 @@ Partial Public Class QuickMapPolyEdit
                     DrawXorLine(Map, m_PolyWorkArea.Item(1), ptScreen)
                     m_PolyWorkArea.Add(ptScreen)
 
-                    Dim IBMGraphics As System.Drawing.Graphics
+                    Dim oGraphics As System.Drawing.Graphics
                     Dim fLineLength As Single, fTotLineLength As Single
 
-                    IBMGraphics = Map.CreateGraphics
+                    oGraphics = Map.CreateGraphics
                     Dim penLine As New Pen(System.Drawing.Color.Red, 3)
-                    IBMGraphics.DrawLine(penLine, m_ptDrawLast, ptScreen)
+                    oGraphics.DrawLine(penLine, m_ptDrawLast, ptScreen)
                     penLine.Dispose()
-                    IBMGraphics.Dispose()
+                    oGraphics.Dispose()
 
                     Dim oSegment As PolyMap.MapLineSegment = New PolyMap.MapLineSegment(m_PolyWorkArea.Item(1), ptScreen, Me.m_MapCoords, "")
 
@@ -515,14 +515,14 @@ Partial Public Class QuickMapPolyEdit
                     ' No closing XOR line here, because an open line has no closing edge.
                     m_PolyWorkArea.Add(ptScreen)
 
-                    Dim IBMGraphics As System.Drawing.Graphics
+                    Dim oGraphics As System.Drawing.Graphics
                     Dim fLineLength As Single, fTotLineLength As Single
 
-                    IBMGraphics = Map.CreateGraphics
+                    oGraphics = Map.CreateGraphics
                     Dim penLine As New Pen(System.Drawing.Color.Red, 3)
-                    IBMGraphics.DrawLine(penLine, m_ptDrawLast, ptScreen)
+                    oGraphics.DrawLine(penLine, m_ptDrawLast, ptScreen)
                     penLine.Dispose()
-                    IBMGraphics.Dispose()
+                    oGraphics.Dispose()
 
                     Dim oSegment As PolyMap.MapLineSegment = New PolyMap.MapLineSegment(m_PolyWorkArea.Item(1), ptScreen, Me.m_MapCoords, "")
                     fLineLength = Math.Round(oSegment.LengthInMiles, 3)
