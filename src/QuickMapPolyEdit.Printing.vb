@@ -800,9 +800,7 @@ Partial Public Class QuickMapPolyEdit
 
                 lst = New System.Collections.ArrayList()
                 PolygonInputGate(mapPrimaryOutline, lst)
-                Dim nCount As Integer
-                nCount = lst.Count
-                If (nCount = 0) Then
+                If (lst.Count = 0) Then
                     MsgBox("Error processing new polygon; Modifications not saved.", MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, Nothing)
                     mapPrimaryOutline = Nothing
                     Exit Sub
