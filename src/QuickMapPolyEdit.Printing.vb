@@ -211,8 +211,8 @@ Partial Public Class QuickMapPolyEdit
             scale = scaleY
         End If
 
-        destWidth = CType(bmpX * scale, Single)
-        destHeight = CType(bmpY * scale, Single)
+        destWidth = bmpX * scale
+        destHeight = bmpY * scale
 
 
         ' The image is anchored at the top-left of the remaining area and is not centred.
@@ -800,9 +800,7 @@ Partial Public Class QuickMapPolyEdit
 
                 lst = New System.Collections.ArrayList()
                 PolygonInputGate(mapPrimaryOutline, lst)
-                Dim nCount As Integer
-                nCount = lst.Count
-                If (nCount = 0) Then
+                If (lst.Count = 0) Then
                     MsgBox("Error processing new polygon; Modifications not saved.", MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, Nothing)
                     mapPrimaryOutline = Nothing
                     Exit Sub
