@@ -47,7 +47,7 @@ Partial Public Class QuickMapPolyEdit
         Dim defMapDescription As MapDescription
         Dim serverInfoN As MapServerInfo
         Dim Myenv As EnvelopeN
-        Dim Mytrunc As MapExtent
+        Dim Myextent As MapExtent
         Dim returnMapImage As MapImage
         Dim imageDisplay As ImageDisplay
         Dim imageType As ImageType
@@ -98,12 +98,12 @@ Partial Public Class QuickMapPolyEdit
             Myenv.XMax = dEast
             Myenv.YMin = dNorth
 
-            Mytrunc = New MapExtent()
-            Mytrunc.Extent = Myenv
+            Myextent = New MapExtent()
+            Myextent.Extent = Myenv
 
             ' sets data frame coordinate system
             ' prepare image setting
-            defMapDescription.MapArea = Mytrunc
+            defMapDescription.MapArea = Myextent
 
             imageType = New ImageType()
             ' replace with something that other image viewers can handle - BMP makes Adobe barf on BIG pictures
